@@ -1,0 +1,21 @@
+namespace ENCX {
+    using System.Runtime.InteropServices;
+
+    /// <summary>
+    /// Creatable settings object passed to S57Manager.OpenSenc2. Only the hidden Address member is
+    /// declared here; it returns a 32-bit uint aliased to ULONG_PTR, so it fits a pointer only in
+    /// 32-bit processes.
+    /// </summary>
+    [ClassInterface(ClassInterfaceType.None)]
+    [TypeLibType(TypeLibTypeFlags.FCanCreate)]
+    [Guid("CB25F60F-7CB6-11E1-8889-0024E84637BE")]
+    [ComImport()]
+    public class S57ManagerInitialisationDataClass : IS57ManagerInitialisationData, S57ManagerInitialisationData {
+        
+        // Hidden attribute(s) added to the method.
+        [DispId(6)]
+        [TypeLibFunc((System.Runtime.InteropServices.TypeLibFuncFlags.FRestricted | System.Runtime.InteropServices.TypeLibFuncFlags.FHidden))]
+        [return: ComAliasName("ENCX.ULONG_PTR")]
+        public virtual extern uint Address();
+    }
+}

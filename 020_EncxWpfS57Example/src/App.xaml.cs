@@ -1,0 +1,9 @@
+namespace Encx.Wpf.S57Example
+{
+    /// <summary>
+    /// Interaction logic for App.xaml
+    /// </summary>
+    public partial class App
+    {
+    }
+}
