@@ -15,6 +15,8 @@ namespace ENCX
     [ClassInterface(ClassInterfaceType.None)]
     public class DongleObserverClass : IDongleObserver, DongleObserver, _IDongleObserverEvents_Event
     {
+        public virtual extern event _IDongleObserverEvents_OnDongleChangeEvtEventHandler OnDongleChangeEvt;
+
         /// <summary>
         /// Register and Unregister are dispatched by DispId 1 and 2. These numbers must match the
         /// toolkit's type library.

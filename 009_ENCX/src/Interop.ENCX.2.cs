@@ -268,6 +268,21 @@ namespace ENCX
 		[DispId(4)]
 		bool DoIdle();
 
+		/// <summary>
+		/// The licence dongle the engine watches; its state changes are reported through
+		/// OnDongleChange once EnableObserver has been called.
+		/// </summary>
+		[DispId(2)]
+		Dongle Dongle { [return: MarshalAs(UnmanagedType.Interface)] get; }
+
+		[DispId(3)]
+		bool ValidDFSFile { get; }
+
+		[DispId(5)]
+		void EnableObserver();
+
+		event _IDongleObserverEvents_OnDongleChangeEvtEventHandler OnDongleChange;
+
 		[DispId(11)]
 		[TypeLibFunc(TypeLibFuncFlags.FHidden | TypeLibFuncFlags.FRestricted)]
 		[return: ComAliasName("ENCX.ULONG_PTR")]

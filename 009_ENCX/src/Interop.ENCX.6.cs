@@ -30,6 +30,14 @@ namespace ENCX
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [DispId(4)]
         public virtual extern bool DoIdle();
+        [DispId(2)]
+        public virtual extern Dongle Dongle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
+        [DispId(3)]
+        public virtual extern bool ValidDFSFile { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; }
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        [DispId(5)]
+        public virtual extern void EnableObserver();
+        public virtual extern event _IDongleObserverEvents_OnDongleChangeEvtEventHandler OnDongleChange;
         /// <summary>
         /// Hidden and restricted, so scripting clients do not see it. The return is a ULONG_PTR
         /// alias declared as uint, which holds only 32 bits; on a 64-bit process a pointer-sized
@@ -117,6 +125,8 @@ namespace ENCX
     [ComSourceInterfaces("ENCX._IRasCatalogueObserverEvents\0\0")]
     public class RasCatalogueObserverClass : IRasCatalogueObserver, RasCatalogueObserver, _IRasCatalogueObserverEvents_Event
     {
+        public virtual extern event _IRasCatalogueObserverEvents_OnChangedEventHandler OnChanged;
+
         /// <summary>
         /// Register attaches the observer to a manager; events come only between Register and
         /// Unregister.

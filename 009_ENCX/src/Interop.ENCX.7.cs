@@ -105,6 +105,10 @@ namespace ENCX {
     [System.Runtime.InteropServices.ComSourceInterfacesAttribute("ENCX._IRouteCheckEvents\0\0")]
     [System.Runtime.InteropServices.GuidAttribute("CB25F691-7CB6-11E1-8889-0024E84637BE")]
     public class RouteCheckClass : IRouteCheck, RouteCheck, _IRouteCheckEvents_Event {
+        public virtual extern event _IRouteCheckEvents_OnCheckCompleteEventHandler OnCheckComplete;
+
+        public virtual extern event _IRouteCheckEvents_OnCheckFailedEventHandler OnCheckFailed;
+
         
         /// <summary>
         /// Synchronous form of the route check: the result comes back as a BSTR marshalled to a
@@ -194,6 +198,8 @@ namespace ENCX {
     [System.Runtime.InteropServices.GuidAttribute("CB25F5FD-7CB6-11E1-8889-0024E84637BE")]
     [System.Runtime.InteropServices.ComSourceInterfacesAttribute("ENCX._IS57CatalogueObserverEvents\0\0")]
     public class S57CatalogueObserverClass : IS57CatalogueObserver, S57CatalogueObserver, _IS57CatalogueObserverEvents_Event {
+        public virtual extern event _IS57CatalogueObserverEvents_OnChangedEventHandler OnChanged;
+
         
         /// <summary>
         /// Indicates which S57Manager to connect to, in order to interrogate the
@@ -511,6 +517,8 @@ namespace ENCX {
     [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
     [System.Runtime.InteropServices.GuidAttribute("CB25F608-7CB6-11E1-8889-0024E84637BE")]
     public class S57DrawClass : IS57Draw, S57Draw, _IS57DrawEvents_Event {
+        public virtual extern event _IS57DrawEvents_OnDrawLayerEventHandler OnDrawLayer;
+
         
         /// <summary>
         /// Binds this draw object to an S57Manager passed as a COM interface. A VPFManager is bound

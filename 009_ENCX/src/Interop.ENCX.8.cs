@@ -157,6 +157,8 @@ namespace ENCX
 	[System.Runtime.InteropServices.ComSourceInterfacesAttribute("ENCX._IVPFCatalogueObserverEvents\0\0")]
 	public class VPFCatalogueObserverClass : IVPFCatalogueObserver, VPFCatalogueObserver, _IVPFCatalogueObserverEvents_Event
 	{
+	    public virtual extern event _IVPFCatalogueObserverEvents_OnChangedEventHandler OnChanged;
+
 		/// <summary>
 		/// Register attaches this observer to the given VPF manager. Unregister detaches it, which
 		/// stops OnChanged notifications.

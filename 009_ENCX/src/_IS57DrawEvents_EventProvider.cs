@@ -147,7 +147,7 @@ namespace ENCX
 
         public void Dispose()
         {
-            Finalize();
+            typeof(_IS57DrawEvents_EventProvider).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             GC.SuppressFinalize(this);
         }
     }

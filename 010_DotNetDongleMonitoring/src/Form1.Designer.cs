@@ -72,15 +72,15 @@ namespace DotNetDongleMonitoring
         {
             switch(m_library.Dongle.State)
             {
-                case ENCX.DongleState.NoDongle:
+                case ENCX.DongleState.DS_NotFound:
                     labDongleState.Text = "No Dongle found, please wait";
 
                     break;
-                case ENCX.DongleState.LookingForDongle:
+                case ENCX.DongleState.DS_Exists:
                     labDongleState.Text = "A Dongle has been found, please wait";
 
                     break;
-                case ENCX.DongleState.DongleActive:
+                case ENCX.DongleState.DS_Active:
                     // Construct an ENCSDK SenC Manager and call its UserPermit method
                     // to compute the User Permit for this dongle.
 

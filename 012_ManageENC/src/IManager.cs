@@ -53,6 +53,11 @@ namespace ManageENC
 		void DownloadAndInstall([In] ManageENC.ENCProvider provider);
 		[DispId(0x11), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
 		void DeleteCells([In, MarshalAs(UnmanagedType.Interface)] CellsForUpdate pCells);
+		// Properties
+		/// <summary>
+		/// True while an installation started by one of the methods above is still running.
+		/// </summary>
+		bool Busy { [DispId(0)] get; }
 	}
 
 

@@ -22,7 +22,9 @@ namespace ManageENC
 	}
 	
 	/// <summary>
-	/// These delegates mirror the event signatures and are hidden from COM.
+	/// These delegates mirror the event signatures and are hidden from COM. Embedded interop
+	/// types bind by the library GUID and name, so both must match the COM type library exactly.
+	/// String arguments arrive as COM BSTRs.
 	/// </summary>
 	[ComVisible(false)]
 	public delegate void _IManagerEvents_OnFinishedEventHandler();

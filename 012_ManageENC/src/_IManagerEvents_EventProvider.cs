@@ -10,7 +10,7 @@ namespace ManageENC
     /// Bridges .NET event add and remove to a COM connection point. Each handler gets its own sink
     /// and Advise cookie, and all sinks share one connection point.
     /// </summary>
-    sealed class _IManagerEvents_EventProvider : _IManagerEvents_Event, IDisposable
+    sealed partial class _IManagerEvents_EventProvider : _IManagerEvents_Event, IDisposable
     {
         /// <summary>
         /// Weak, so the provider does not keep the COM object alive.

@@ -28,7 +28,7 @@ namespace SxS.Core
 
             // Any dongle change is reported as no active dongle and ends the thread, whatever the
             // new state.
-            library.OnDongleChange += (sender, e) =>
+            library.OnDongleChange += () =>
             {
                 Console.WriteLine("No active dongle found");
                 Application.ExitThread();

@@ -1,0 +1,55 @@
+// Stand-in for the chart library's Library, Dongle and DongleObserver objects. The dongle is the
+// licence key: no device can be found here, so it always reports DS_NotFound with no device name,
+// and nothing can set it otherwise. Its state never changes, so no dongle event is raised.
+using System;
+using System.IO;
+using ENCX;
+
+namespace EncXCOM
+{
+    public class Library
+    {
+        string dfsFileName = "";
+        public readonly Event OnDongleChange = new Event();
+
+        public Dongle Dongle { get; } = new Dongle();
+        public bool ValidDFSFile => dfsFileName.Length > 0 && File.Exists(dfsFileName);
+        public bool ObserverEnabled { get; private set; }
+
+        public void Construct(string oemKey, string dfsFileName)
+        {
+            this.dfsFileName = dfsFileName ?? "";
+        }
+
+        public void EnableObserver()
+        {
+            ObserverEnabled = true;
+        }
+
+        public void add_OnDongleChange(Delegate handler) => OnDongleChange.Add(handler);
+        public void remove_OnDongleChange(Delegate handler) => OnDongleChange.Remove(handler);
+    }
+
+    public class Dongle
+    {
+        public DongleState State => DongleState.DS_NotFound;
+        public string DeviceName => "";
+        public int SerialNumber => 0;
+
+        /// <summary>Looks for key devices; there are none on this machine.</summary>
+        public void CheckDevices()
+        {
+        }
+    }
+
+    public class DongleObserver
+    {
+        public readonly Event OnDongleChangeEvt = new Event();
+        public Dongle Dongle { get; private set; }
+
+        public void Register(Dongle dongle) => Dongle = dongle;
+        public void Unregister() => Dongle = null;
+        public void add_OnDongleChangeEvt(Delegate handler) => OnDongleChangeEvt.Add(handler);
+        public void remove_OnDongleChangeEvt(Delegate handler) => OnDongleChangeEvt.Remove(handler);
+    }
+}

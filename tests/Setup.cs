@@ -1,0 +1,59 @@
+using System;
+using System.Diagnostics;
+using System.IO;
+using System.Reflection;
+using NUnit.Framework;
+
+namespace Tests
+{
+    /// <summary>Registers the chart library's stand-in once, as the launcher does for a program.</summary>
+    [SetUpFixture]
+    public class Setup
+    {
+        [OneTimeSetUp]
+        public void RegisterStandIn() => EncXCOM.Activation.Register();
+    }
+
+    /// <summary>Reaches the programs' own (non-public) members as they are written.</summary>
+    static class Program
+    {
+        const BindingFlags All = BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.Static;
+
+        public static Type Type(string name) => System.Type.GetType(name, true);
+
+        public static object Call(object target, string method, params object[] args)
+        {
+            var type = target as Type ?? target.GetType();
+            return type.GetMethod(method, All).Invoke(target is Type ? null : target, args);
+        }
+
+        public static T Field<T>(object target, string name) => (T)target.GetType().GetField(name, All).GetValue(target);
+
+        public static string Output(Action action)
+        {
+            var old = Console.Out;
+            var text = new StringWriter();
+            Console.SetOut(text);
+            try { action(); }
+            finally { Console.SetOut(old); }
+            return text.ToString();
+        }
+
+        /// <summary>Runs a built program in a process of its own; returns what it printed.</summary>
+        public static string Run(string exe, params string[] args)
+        {
+            string bin = Path.GetDirectoryName(typeof(Program).Assembly.Location);
+            var info = new ProcessStartInfo("mono", "\"" + Path.Combine(bin, exe) + "\" " + string.Join(" ", args))
+            {
+                UseShellExecute = false,
+                RedirectStandardOutput = true,
+            };
+            using (var p = System.Diagnostics.Process.Start(info))
+            {
+                string output = p.StandardOutput.ReadToEnd();
+                p.WaitForExit();
+                return output;
+            }
+        }
+    }
+}
