@@ -33,6 +33,7 @@ namespace WVSDemo
         ENCX.Library m_lib = new ENCX.LibraryClass();
         ENCX.S57Manager m_senc = new ENCX.S57ManagerClass();
         ENCX.S57Draw m_draw = new ENCX.S57DrawClass();
+        ENCX.S57CatalogueObserver m_catNotify = new ENCX.S57CatalogueObserverClass();
         private CheckBox checkBoxDashed;
         private System.Windows.Forms.Label label3;
 
@@ -55,9 +56,9 @@ namespace WVSDemo
             checkBoxGridLabel.Enabled = checkBoxDrawGrid.Checked;
             // Checking a button here raises its CheckedChanged handler, which writes the same
             // palette type back and repaints.
-            radioButtonDay.Checked = m_draw.DisplayPalette.PalType == PaletteType.DAY;
-            radioButtonDusk.Checked = m_draw.DisplayPalette.PalType == PaletteType.DUSK;
-            radioButtonNight.Checked = m_draw.DisplayPalette.PalType == PaletteType.NIGHT;
+            radioButtonDay.Checked = m_draw.DisplayPalette.PalType == PaletteType.PalDay;
+            radioButtonDusk.Checked = m_draw.DisplayPalette.PalType == PaletteType.PalDusk;
+            radioButtonNight.Checked = m_draw.DisplayPalette.PalType == PaletteType.PalNight;
         }
 
         protected override void Dispose(bool disposing)
@@ -319,6 +320,10 @@ namespace WVSDemo
             // have been set.
             S57Control1.Init(m_draw, m_lib.Dongle);
 
+            // Repaint when the SENC's cells change.
+            m_catNotify.Register(m_senc);
+            m_catNotify.OnChanged += m_catNotify_OnChanged;
+
             // Register for overlay draw events.
             EncXControls.S57Control.PaintOverlaysEvent += new EncXControls.S57Control.PaintOverlays(OnPaintOverlays);
         }
@@ -531,19 +536,19 @@ namespace WVSDemo
                     // raises OnWidthChange, which parses the shown text and writes it back.
                     cboWVSelWidth.Text = ((int)m_draw.GridDisplaySettings.GridPen1.Width).ToString();
                     checkBoxDashed.Enabled = true;
-                    checkBoxDashed.Checked = m_draw.GridDisplaySettings.GridPen1.Style == PenStyle.PEN_DASH;
+                    checkBoxDashed.Checked = m_draw.GridDisplaySettings.GridPen1.Style == PenStyle.PS_Dashed;
                     break;
                 case "Grid Line 2":
                     cboWVSelWidth.Enabled = true;
                     cboWVSelWidth.Text = ((int)m_draw.GridDisplaySettings.GridPen2.Width).ToString();
                     checkBoxDashed.Enabled = true;
-                    checkBoxDashed.Checked = m_draw.GridDisplaySettings.GridPen2.Style == PenStyle.PEN_DASH;
+                    checkBoxDashed.Checked = m_draw.GridDisplaySettings.GridPen2.Style == PenStyle.PS_Dashed;
                     break;
                 case "Grid Line 3":
                     cboWVSelWidth.Enabled = true;
                     cboWVSelWidth.Text = ((int)m_draw.GridDisplaySettings.GridPen3.Width).ToString();
                     checkBoxDashed.Enabled = true;
-                    checkBoxDashed.Checked = m_draw.GridDisplaySettings.GridPen3.Style == PenStyle.PEN_DASH;
+                    checkBoxDashed.Checked = m_draw.GridDisplaySettings.GridPen3.Style == PenStyle.PS_Dashed;
                     break;
                 case "Grid Label":
                     cboWVSelWidth.Enabled = false;
@@ -616,19 +621,19 @@ namespace WVSDemo
 
         private void radioButtonDay_CheckedChanged(object sender, EventArgs e)
         {
-            m_draw.DisplayPalette.PalType = PaletteType.DAY;
+            m_draw.DisplayPalette.PalType = PaletteType.PalDay;
             S57Control1.Invalidate();
         }
 
         private void radioButtonDusk_CheckedChanged(object sender, EventArgs e)
         {
-            m_draw.DisplayPalette.PalType = PaletteType.DUSK;
+            m_draw.DisplayPalette.PalType = PaletteType.PalDusk;
             S57Control1.Invalidate();
         }
 
         private void radioButtonNight_CheckedChanged(object sender, EventArgs e)
         {
-            m_draw.DisplayPalette.PalType = PaletteType.NIGHT;
+            m_draw.DisplayPalette.PalType = PaletteType.PalNight;
             S57Control1.Invalidate();
         }
 
@@ -655,15 +660,15 @@ namespace WVSDemo
                 case "Lake Outline":
                     break;
 	            case "Grid Line 1":
-	                m_draw.GridDisplaySettings.GridPen1.Style = checkBoxDashed.Checked ? PenStyle.PEN_DASH : PenStyle.PEN_SOLID;
+	                m_draw.GridDisplaySettings.GridPen1.Style = checkBoxDashed.Checked ? PenStyle.PS_Dashed : PenStyle.PS_Solid;
 	                S57Control1.Invalidate();
 	                break;
                 case "Grid Line 2":
-                    m_draw.GridDisplaySettings.GridPen2.Style = checkBoxDashed.Checked ? PenStyle.PEN_DASH : PenStyle.PEN_SOLID;
+                    m_draw.GridDisplaySettings.GridPen2.Style = checkBoxDashed.Checked ? PenStyle.PS_Dashed : PenStyle.PS_Solid;
                     S57Control1.Invalidate();
                     break;
                 case "Grid Line 3":
-                    m_draw.GridDisplaySettings.GridPen3.Style = checkBoxDashed.Checked ? PenStyle.PEN_DASH : PenStyle.PEN_SOLID;
+                    m_draw.GridDisplaySettings.GridPen3.Style = checkBoxDashed.Checked ? PenStyle.PS_Dashed : PenStyle.PS_Solid;
                     S57Control1.Invalidate();
                     break;
 	            case "Grid Label":

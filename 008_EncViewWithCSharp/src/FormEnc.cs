@@ -92,6 +92,38 @@ namespace EncViewWithCSharp
             }
         }
 
+        /// <summary>
+        /// Opens the SENC, shows the Humber where the overlays are, and wires the control, the
+        /// observers and the overlay painting to this form.
+        /// </summary>
+        private void InitializeENCXControl()
+        {
+            try
+            {
+                this.m_lib.Construct("", "");
+                this.m_senc.OpenSenc(this.m_lib, this.SencPath);
+            }
+            catch (Exception e)
+            {
+                MessageBox.Show("Error when opening SENC: " + e.ToString());
+            }
+            this.m_draw.SetManager(this.m_senc);
+            var newPosition = new GeoRectClass();
+            newPosition.LatN = 53.9;
+            newPosition.LonW = -0.5;
+            newPosition.LatS = 53.5;
+            newPosition.LonE = 0.1;
+            this.m_draw.SetPositionAndScale(newPosition);
+            this.S57Control1.Init(this.m_draw, this.m_lib.Dongle);
+            this.m_dongleNotify.Register(this.m_lib.Dongle);
+            this.m_dongleNotify.OnDongleChangeEvt += this.m_notify_OnDongleChangeEvt;
+            this.m_catNotify.Register(this.m_senc);
+            this.m_catNotify.OnChanged += this.m_catNotify_OnChanged;
+            this.S57Control1.MouseClick += this.OnControlMouseClick;
+            S57Control.PaintOverlaysEvent += this.OnPaintOverlays;
+            this.UpdateDongleLabel();
+        }
+
         private Library m_lib = new LibraryClass();
         private S57Manager m_senc = new S57ManagerClass();
         private S57Draw m_draw = new S57DrawClass();

@@ -22,5 +22,8 @@ namespace ENCX
         [DispId(4)]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         public virtual extern uint Address();
+
+        [DispId(100)]
+        public virtual extern PaletteType PalType { get; set; }
     }
 }

@@ -62,6 +62,9 @@ namespace ENCX
 		[TypeLibFunc(TypeLibFuncFlags.FHidden | TypeLibFuncFlags.FRestricted)]
 		[return: ComAliasName("ENCX.ULONG_PTR")]
 		uint Address();
+
+		[DispId(100)]
+		bool PointInView { get; }
 	}
 
 	[ComImport]
@@ -111,6 +114,15 @@ namespace ENCX
 
 		[DispId(9)]
 		void ParseMGRS([In][MarshalAs(UnmanagedType.BStr)] string newVal);
+
+		[DispId(100)]
+		double Lat { get; set; }
+
+		[DispId(101)]
+		double Lon { get; set; }
+
+		[DispId(102)]
+		string FormattedPosition { get; }
 	}
 
 	[ComImport]
@@ -155,6 +167,12 @@ namespace ENCX
 		[TypeLibFunc(TypeLibFuncFlags.FHidden | TypeLibFuncFlags.FRestricted)]
 		[return: ComAliasName("ENCX.ULONG_PTR")]
 		uint Address();
+
+		[DispId(100)]
+		int Count { get; }
+
+		[DispId(101)]
+		GeoPoint this[int index] { get; }
 	}
 
 	[TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
@@ -167,6 +185,18 @@ namespace ENCX
 		[TypeLibFunc(TypeLibFuncFlags.FHidden | TypeLibFuncFlags.FRestricted)]
 		[return: ComAliasName("ENCX.ULONG_PTR")]
 		uint Address();
+
+		[DispId(100)]
+		double LatN { get; set; }
+
+		[DispId(101)]
+		double LatS { get; set; }
+
+		[DispId(102)]
+		double LonE { get; set; }
+
+		[DispId(103)]
+		double LonW { get; set; }
 	}
 
 	[ComImport]
@@ -183,6 +213,24 @@ namespace ENCX
 		[TypeLibFunc(TypeLibFuncFlags.FHidden | TypeLibFuncFlags.FRestricted)]
 		[return: ComAliasName("ENCX.ULONG_PTR")]
 		uint Address();
+
+		[DispId(100)]
+		bool Show { get; set; }
+
+		[DispId(101)]
+		bool ShowLabels { get; set; }
+
+		[DispId(102)]
+		GridPen GridPen1 { get; }
+
+		[DispId(103)]
+		GridPen GridPen2 { get; }
+
+		[DispId(104)]
+		GridPen GridPen3 { get; }
+
+		[DispId(105)]
+		uint LabelColour { get; set; }
 	}
 
 	[InterfaceType(ComInterfaceType.InterfaceIsDual)]
@@ -199,6 +247,15 @@ namespace ENCX
 		[TypeLibFunc(TypeLibFuncFlags.FHidden | TypeLibFuncFlags.FRestricted)]
 		[return: ComAliasName("ENCX.ULONG_PTR")]
 		uint Address();
+
+		[DispId(100)]
+		uint Colour { get; set; }
+
+		[DispId(101)]
+		float Width { get; set; }
+
+		[DispId(102)]
+		PenStyle Style { get; set; }
 	}
 
 	[ComImport]
@@ -299,6 +356,12 @@ namespace ENCX
 		[TypeLibFunc(TypeLibFuncFlags.FHidden | TypeLibFuncFlags.FRestricted)]
 		[return: ComAliasName("ENCX.ULONG_PTR")]
 		uint Address();
+
+		[DispId(100)]
+		float X { get; set; }
+
+		[DispId(101)]
+		float Y { get; set; }
 	}
 
 	[ComImport]
@@ -311,6 +374,9 @@ namespace ENCX
 		[TypeLibFunc(TypeLibFuncFlags.FRestricted)]
 		[return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalType = "System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, CustomMarshalers, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a")]
 		new System.Collections.IEnumerator GetEnumerator();
+
+		[DispId(100)]
+		int Count { get; }
 	}
 
 	[TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
@@ -323,6 +389,18 @@ namespace ENCX
 		[TypeLibFunc(TypeLibFuncFlags.FHidden | TypeLibFuncFlags.FRestricted)]
 		[return: ComAliasName("ENCX.ULONG_PTR")]
 		uint Address();
+
+		[DispId(100)]
+		int Left { get; set; }
+
+		[DispId(101)]
+		int Top { get; set; }
+
+		[DispId(102)]
+		int Width { get; set; }
+
+		[DispId(103)]
+		int Height { get; set; }
 	}
 
 	[ComImport]
@@ -335,6 +413,12 @@ namespace ENCX
 		[TypeLibFunc(TypeLibFuncFlags.FHidden | TypeLibFuncFlags.FRestricted)]
 		[return: ComAliasName("ENCX.ULONG_PTR")]
 		uint Address();
+
+		[DispId(100)]
+		int Width { get; set; }
+
+		[DispId(101)]
+		int Height { get; set; }
 	}
 
 	[ComImport]
@@ -395,5 +479,8 @@ namespace ENCX
 		[TypeLibFunc(TypeLibFuncFlags.FHidden | TypeLibFuncFlags.FRestricted)]
 		[return: ComAliasName("ENCX.ULONG_PTR")]
 		uint Address();
+
+		[DispId(100)]
+		string ChartIdentifier { get; }
 	}
 }

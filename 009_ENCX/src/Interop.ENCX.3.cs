@@ -72,6 +72,15 @@ namespace ENCX
         [DispId(0x18), MethodImpl(MethodImplOptions.InternalCall)]
         [return: MarshalAs(UnmanagedType.Interface)]
         GeoPix PanelGeoPix([In, MarshalAs(UnmanagedType.Interface)] RasPanelIdentifier panelid);
+
+        [DispId(100)]
+        PixelSize ChartSize { get; }
+
+        [DispId(101)]
+        uint Magnify { get; set; }
+
+        [DispId(102)]
+        GeoPixCollection VisibleGeoPix { get; }
     }
 
     [ComImport, Guid("CB25F62F-7CB6-11E1-8889-0024E84637BE"), TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]

@@ -189,6 +189,60 @@ namespace ENCX
         [TypeLibFunc((TypeLibFuncFlags.FRestricted | TypeLibFuncFlags.FHidden))]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         uint Address();
+
+        [DispId(100)]
+        bool get_ViewingGroup(int ID);
+
+        [DispId(101)]
+        void set_ViewingGroup(int ID, bool pVal);
+
+        [DispId(102)]
+        int NumDepthZones { get; set; }
+
+        [DispId(103)]
+        double VeryShallowContourMetres { get; set; }
+
+        [DispId(104)]
+        double ShallowContourMetres { get; set; }
+
+        [DispId(105)]
+        double SlightlyShallowContourMetres { get; set; }
+
+        [DispId(106)]
+        double SafetyContourMetres { get; set; }
+
+        [DispId(107)]
+        double SlightlyDeepContourMetres { get; set; }
+
+        [DispId(108)]
+        double DeepContourMetres { get; set; }
+
+        [DispId(109)]
+        double VeryDeepContourMetres { get; set; }
+
+        [DispId(110)]
+        double SafetyDepthMetres { get; set; }
+
+        [DispId(111)]
+        double CompilationScaleZoomFactor { get; set; }
+
+        [DispId(112)]
+        S57DisplayImprovements ImprovementsLevel { get; set; }
+
+        [DispId(113)]
+        S57DepthDisplayUnits DepthDisplayUnits { get; set; }
+
+        [DispId(114)]
+        bool DeclutterText { get; set; }
+
+        [DispId(115)]
+        bool DeclutterSoundings { get; set; }
+
+        [DispId(116)]
+        bool TwoColourShadingForDepthZones { get; set; }
+
+        [DispId(117)]
+        bool OverscaleIndicator { get; set; }
     }
     
     /// <summary>
@@ -341,6 +395,36 @@ namespace ENCX
         [DispId(39)]
         [return: MarshalAs(UnmanagedType.BStr)]
         string VPFCoveragesAtPoint([In, MarshalAs(UnmanagedType.Interface)] PixelPoint pixelPt);
+
+        [DispId(100)]
+        S57DisplaySettings DisplaySettings { get; }
+
+        [DispId(101)]
+        GridDisplaySettings GridDisplaySettings { get; }
+
+        [DispId(102)]
+        WVSDisplaySettings WVSDisplaySettings { get; }
+
+        [DispId(103)]
+        DisplayPalette DisplayPalette { get; }
+
+        [DispId(104)]
+        uint BackgroundColour { get; set; }
+
+        [DispId(105)]
+        double PixelSizeMetres { get; set; }
+
+        [DispId(106)]
+        int DisplayScale { get; }
+
+        [DispId(107)]
+        GeoPix GeoPix { get; }
+
+        [DispId(108)]
+        GeoPoint PositionOfCentre { get; }
+
+        [DispId(109)]
+        S57Projection ProjectionType { get; set; }
     }
     
     /// <summary>

@@ -393,5 +393,41 @@ namespace ENCX
 		[return: ComAliasName("ENCX.ULONG_PTR")]
 
 		uint Address();
+
+		[DispId(100)]
+		uint LandColour { get; set; }
+
+		[DispId(101)]
+		uint LandOutlineColour { get; set; }
+
+		[DispId(102)]
+		uint AntarcticaColour { get; set; }
+
+		[DispId(103)]
+		uint AntarcticaOutlineColour { get; set; }
+
+		[DispId(104)]
+		uint RiverColour { get; set; }
+
+		[DispId(105)]
+		uint BorderColour { get; set; }
+
+		[DispId(106)]
+		uint LakeColour { get; set; }
+
+		[DispId(107)]
+		uint LakeOutlineColour { get; set; }
+
+		[DispId(108)]
+		float LandOutlineWidth { get; set; }
+
+		[DispId(109)]
+		float RiverWidth { get; set; }
+
+		[DispId(110)]
+		float BorderWidth { get; set; }
+
+		[DispId(111)]
+		float LakeOutlineWidth { get; set; }
 	}
 }

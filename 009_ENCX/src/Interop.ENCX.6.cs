@@ -65,6 +65,12 @@ namespace ENCX
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         public virtual extern uint Address();
+
+        [DispId(100)]
+        public virtual extern float X { get; set; }
+
+        [DispId(101)]
+        public virtual extern float Y { get; set; }
     }
 
     /// <summary>
@@ -85,6 +91,9 @@ namespace ENCX
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalType="System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, CustomMarshalers, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a")]
         public virtual extern IEnumerator GetEnumerator();
+
+        [DispId(100)]
+        public virtual extern int Count { get; }
     }
 
     /// <summary>
@@ -99,6 +108,18 @@ namespace ENCX
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         public virtual extern uint Address();
+
+        [DispId(100)]
+        public virtual extern int Left { get; set; }
+
+        [DispId(101)]
+        public virtual extern int Top { get; set; }
+
+        [DispId(102)]
+        public virtual extern int Width { get; set; }
+
+        [DispId(103)]
+        public virtual extern int Height { get; set; }
     }
 
     [ComImport]
@@ -112,6 +133,12 @@ namespace ENCX
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         public virtual extern uint Address();
+
+        [DispId(100)]
+        public virtual extern int Width { get; set; }
+
+        [DispId(101)]
+        public virtual extern int Height { get; set; }
     }
 
     /// <summary>
@@ -156,6 +183,9 @@ namespace ENCX
         [DispId(4)]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         public virtual extern uint Address();
+
+        [DispId(100)]
+        public virtual extern string ChartIdentifier { get; }
     }
 
     [ComImport]
@@ -217,6 +247,15 @@ namespace ENCX
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [DispId(24)]
         public virtual extern GeoPix PanelGeoPix([In, MarshalAs(UnmanagedType.Interface)] RasPanelIdentifier panelid);
+
+        [DispId(100)]
+        public virtual extern PixelSize ChartSize { get; }
+
+        [DispId(101)]
+        public virtual extern uint Magnify { get; set; }
+
+        [DispId(102)]
+        public virtual extern GeoPixCollection VisibleGeoPix { get; }
     }
 
     /// <summary>

@@ -505,6 +505,60 @@ namespace ENCX {
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Struct)]
         public virtual extern object Clone();
+
+        [System.Runtime.InteropServices.DispIdAttribute(100)]
+        public virtual extern bool get_ViewingGroup(int ID);
+
+        [System.Runtime.InteropServices.DispIdAttribute(101)]
+        public virtual extern void set_ViewingGroup(int ID, bool pVal);
+
+        [System.Runtime.InteropServices.DispIdAttribute(102)]
+        public virtual extern int NumDepthZones { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(103)]
+        public virtual extern double VeryShallowContourMetres { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(104)]
+        public virtual extern double ShallowContourMetres { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(105)]
+        public virtual extern double SlightlyShallowContourMetres { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(106)]
+        public virtual extern double SafetyContourMetres { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(107)]
+        public virtual extern double SlightlyDeepContourMetres { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(108)]
+        public virtual extern double DeepContourMetres { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(109)]
+        public virtual extern double VeryDeepContourMetres { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(110)]
+        public virtual extern double SafetyDepthMetres { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(111)]
+        public virtual extern double CompilationScaleZoomFactor { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(112)]
+        public virtual extern S57DisplayImprovements ImprovementsLevel { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(113)]
+        public virtual extern S57DepthDisplayUnits DepthDisplayUnits { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(114)]
+        public virtual extern bool DeclutterText { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(115)]
+        public virtual extern bool DeclutterSoundings { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(116)]
+        public virtual extern bool TwoColourShadingForDepthZones { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(117)]
+        public virtual extern bool OverscaleIndicator { get; set; }
     }
     
     /// <summary>
@@ -681,5 +735,35 @@ namespace ENCX {
         [System.Runtime.InteropServices.DispIdAttribute(39)]
         [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)]
         public virtual extern string VPFCoveragesAtPoint([System.Runtime.InteropServices.In()] [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)] PixelPoint pixelPt);
+
+        [System.Runtime.InteropServices.DispIdAttribute(100)]
+        public virtual extern S57DisplaySettings DisplaySettings { get; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(101)]
+        public virtual extern GridDisplaySettings GridDisplaySettings { get; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(102)]
+        public virtual extern WVSDisplaySettings WVSDisplaySettings { get; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(103)]
+        public virtual extern DisplayPalette DisplayPalette { get; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(104)]
+        public virtual extern uint BackgroundColour { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(105)]
+        public virtual extern double PixelSizeMetres { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(106)]
+        public virtual extern int DisplayScale { get; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(107)]
+        public virtual extern GeoPix GeoPix { get; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(108)]
+        public virtual extern GeoPoint PositionOfCentre { get; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(109)]
+        public virtual extern S57Projection ProjectionType { get; set; }
     }
 }

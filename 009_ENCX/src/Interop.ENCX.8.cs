@@ -320,6 +320,42 @@ namespace ENCX
 		[System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
 		[return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Struct)]
 		public virtual extern object Clone();
+
+		[System.Runtime.InteropServices.DispIdAttribute(100)]
+		public virtual extern uint LandColour { get; set; }
+
+		[System.Runtime.InteropServices.DispIdAttribute(101)]
+		public virtual extern uint LandOutlineColour { get; set; }
+
+		[System.Runtime.InteropServices.DispIdAttribute(102)]
+		public virtual extern uint AntarcticaColour { get; set; }
+
+		[System.Runtime.InteropServices.DispIdAttribute(103)]
+		public virtual extern uint AntarcticaOutlineColour { get; set; }
+
+		[System.Runtime.InteropServices.DispIdAttribute(104)]
+		public virtual extern uint RiverColour { get; set; }
+
+		[System.Runtime.InteropServices.DispIdAttribute(105)]
+		public virtual extern uint BorderColour { get; set; }
+
+		[System.Runtime.InteropServices.DispIdAttribute(106)]
+		public virtual extern uint LakeColour { get; set; }
+
+		[System.Runtime.InteropServices.DispIdAttribute(107)]
+		public virtual extern uint LakeOutlineColour { get; set; }
+
+		[System.Runtime.InteropServices.DispIdAttribute(108)]
+		public virtual extern float LandOutlineWidth { get; set; }
+
+		[System.Runtime.InteropServices.DispIdAttribute(109)]
+		public virtual extern float RiverWidth { get; set; }
+
+		[System.Runtime.InteropServices.DispIdAttribute(110)]
+		public virtual extern float BorderWidth { get; set; }
+
+		[System.Runtime.InteropServices.DispIdAttribute(111)]
+		public virtual extern float LakeOutlineWidth { get; set; }
 	}
 
 	[System.Runtime.InteropServices.ComImportAttribute()]

@@ -63,6 +63,15 @@ namespace ENCX
         [MethodImplAttribute(MethodImplOptions.InternalCall)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object Clone();
+
+        [DispId(100)]
+        public virtual extern double Lat { get; set; }
+
+        [DispId(101)]
+        public virtual extern double Lon { get; set; }
+
+        [DispId(102)]
+        public virtual extern string FormattedPosition { get; }
     }
     
     [GuidAttribute("CB25F5F9-7CB6-11E1-8889-0024E84637BE")]
@@ -77,6 +86,9 @@ namespace ENCX
         [DispIdAttribute(6)]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         public virtual extern uint Address();
+
+        [DispId(100)]
+        public virtual extern GeoPoints Points { get; }
     }
     
     [GuidAttribute("CB25F5FA-7CB6-11E1-8889-0024E84637BE")]
@@ -91,6 +103,18 @@ namespace ENCX
         [DispIdAttribute(6)]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         public virtual extern uint Address();
+
+        [DispId(100)]
+        public virtual extern double LatN { get; set; }
+
+        [DispId(101)]
+        public virtual extern double LatS { get; set; }
+
+        [DispId(102)]
+        public virtual extern double LonE { get; set; }
+
+        [DispId(103)]
+        public virtual extern double LonW { get; set; }
     }
     
     [GuidAttribute("CB25F5FB-7CB6-11E1-8889-0024E84637BE")]
@@ -121,6 +145,15 @@ namespace ENCX
         [DispIdAttribute(10)]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         public virtual extern uint Address();
+
+        [DispId(100)]
+        public virtual extern GeoLineType LineType { get; set; }
+
+        [DispId(101)]
+        public virtual extern GeoPoint Point1 { get; set; }
+
+        [DispId(102)]
+        public virtual extern GeoPoint Point2 { get; set; }
     }
     
     /// <summary>
@@ -131,6 +164,7 @@ namespace ENCX
     {
         GL_GreatCircle = 0,
         GL_Rhumb = 1,
+        GL_Geo = 2,
     }
     
     /// <summary>
@@ -196,6 +230,9 @@ namespace ENCX
         [DispIdAttribute(14)]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         public virtual extern uint Address();
+
+        [DispId(100)]
+        public virtual extern bool PointInView { get; }
     }
     
     [GuidAttribute("CB25F65E-7CB6-11E1-8889-0024E84637BE")]
@@ -236,6 +273,24 @@ namespace ENCX
         [MethodImplAttribute(MethodImplOptions.InternalCall)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object Clone();
+
+        [DispId(100)]
+        public virtual extern bool Show { get; set; }
+
+        [DispId(101)]
+        public virtual extern bool ShowLabels { get; set; }
+
+        [DispId(102)]
+        public virtual extern GridPen GridPen1 { get; }
+
+        [DispId(103)]
+        public virtual extern GridPen GridPen2 { get; }
+
+        [DispId(104)]
+        public virtual extern GridPen GridPen3 { get; }
+
+        [DispId(105)]
+        public virtual extern uint LabelColour { get; set; }
     }
     
     [GuidAttribute("CB25F689-7CB6-11E1-8889-0024E84637BE")]
@@ -257,6 +312,15 @@ namespace ENCX
         [MethodImplAttribute(MethodImplOptions.InternalCall)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object Clone();
+
+        [DispId(100)]
+        public virtual extern uint Colour { get; set; }
+
+        [DispId(101)]
+        public virtual extern float Width { get; set; }
+
+        [DispId(102)]
+        public virtual extern PenStyle Style { get; set; }
     }
     
     /// <summary>
@@ -288,6 +352,9 @@ namespace ENCX
         [TypeLibFuncAttribute((TypeLibFuncFlags.FHidden | TypeLibFuncFlags.FRestricted))]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         uint Address();
+
+        [DispId(100)]
+        PaletteType PalType { get; set; }
     }
     
     [GuidAttribute("CB25F65D-7CB6-11E1-8889-0024E84637BE")]
@@ -317,6 +384,9 @@ namespace ENCX
         [TypeLibFuncAttribute((TypeLibFuncFlags.FHidden | TypeLibFuncFlags.FRestricted))]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         uint Address();
+
+        [DispId(100)]
+        GeoPoints Points { get; }
     }
     
     [GuidAttribute("CB25F61A-7CB6-11E1-8889-0024E84637BE")]
@@ -346,6 +416,15 @@ namespace ENCX
         [TypeLibFuncAttribute((TypeLibFuncFlags.FHidden | TypeLibFuncFlags.FRestricted))]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         uint Address();
+
+        [DispId(100)]
+        GeoLineType LineType { get; set; }
+
+        [DispId(101)]
+        GeoPoint Point1 { get; set; }
+
+        [DispId(102)]
+        GeoPoint Point2 { get; set; }
     }
     
     /// <summary>
@@ -451,5 +530,11 @@ namespace ENCX
         [MethodImplAttribute(MethodImplOptions.InternalCall)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object Clone();
+
+        [DispId(100)]
+        public virtual extern int Count { get; }
+
+        [DispId(101)]
+        public virtual extern GeoPoint this[int index] { get; }
     }
 }

@@ -7,5 +7,6 @@ namespace ENCX {
         S57Projection_Cylindrical = 0,
         S57Projection_Mercator = 1,
         S57Projection_PolarStereographic = 2,
+        S57Projection_Tangential = 3,
     }
 }

@@ -62,6 +62,23 @@ namespace EncXControls
         }
 
 
+        /// <summary>
+        /// Takes the draw object to show, sizes it to the control, centres the scroll bars and
+        /// repaints on every dongle change, since chart data depends on the dongle.
+        /// </summary>
+        public void Init(S57Draw s57Draw, Dongle dongle)
+        {
+            m_s57Draw = s57Draw;
+            // The bars are relative controls (see OnScrollBy): a wide range keeps the thumb free.
+            hScrollBar.Maximum = vScrollBar.Maximum = 10000;
+            m_dongleObserver = new DongleObserverClass();
+            m_dongleObserver.Register(dongle);
+            m_dongleObserver.OnDongleChangeEvt += OnDongleChanged;
+            if (DoOnSize())
+                ResetScrollPos(ScrollBar.SB_BOTH);
+            Invalidate();
+        }
+
         ////////////////////////////////////////////////////////////////////////
         // Event Handlers
         private void OnDongleChanged()

@@ -87,26 +87,26 @@ Public Class FormEnc
         ' Setting CheckEncImprovements.Checked below raises CheckedChanged when the box starts
         ' unchecked, and that handler writes the level again. Keep both values the same, or the
         ' handler's value wins.
-        ds.ImprovementsLevel = S57DisplayImprovements.S57DisplayImprovementsNoAreaBoundaries
+        ds.ImprovementsLevel = S57DisplayImprovements.S57DisplayImprovements_Max
 
         'This is a convenience property for setting all improvements
         'Here, we will illustrate how to set individual improvements
         CheckEncImprovements.Checked = True
 
-        ds.TextGroup(S57TextGroup.S57TextGroupLightDescriptions) = True
-        ds.TextGroup(S57TextGroup.S57TextGroupAdditionalSoundingDepths) = True
+        ds.set_TextGroup(S57TextGroup.S57TextGroupLightDescriptions, True)
+        ds.set_TextGroup(S57TextGroup.S57TextGroupAdditionalSoundingDepths, True)
         ds.SafetyContourMetres = 10
         ds.SafetyDepthMetres = 10
 
         'Turn off some display categories the NOAA way
-        ds.ViewingGroup(11000) = False
-        ds.ViewingGroup(21030) = False
+        ds.set_ViewingGroup(11000, False)
+        ds.set_ViewingGroup(21030, False)
         'we can set them individually 
-        ds.ViewingGroup(33010) = True
+        ds.set_ViewingGroup(33010, True)
         'or as part of a range
-        ds.ViewingGroup(33020) = True
-        ds.ViewingGroup(33021) = True
-        ds.ViewingGroup(33022) = False
+        ds.set_ViewingGroup(33020, True)
+        ds.set_ViewingGroup(33021, True)
+        ds.set_ViewingGroup(33022, False)
         'Numbers taken from the UKHO IP
 
         ds.SetViewingGroupRange(31000, 31040, False)
@@ -120,12 +120,12 @@ Public Class FormEnc
         Label2.Text += "State " + libr.Dongle.State.ToString
     End Sub
 
-    Private Sub OnDongleChange() Handles dongleNotify.OnChange
+    Private Sub OnDongleChange() Handles dongleNotify.OnDongleChangeEvt
         UpdateDongleLabel()
         S57Control1.Invalidate()
     End Sub
 
-    Private Sub OnCatChange() Handles catNotify.OnChange
+    Private Sub OnCatChange() Handles catNotify.OnChanged
         S57Control1.Invalidate()
     End Sub
 
@@ -182,16 +182,16 @@ Public Class FormEnc
 
     Private Sub CheckEncImprovements_CheckedChanged(sender As Object, e As EventArgs) Handles CheckEncImprovements.CheckedChanged
         If CType(sender, CheckBox).Checked Then
-            draw.DisplaySettings.ImprovementsLevel = S57DisplayImprovements.S57DisplayImprovementsNoAreaBoundaries
+            draw.DisplaySettings.ImprovementsLevel = S57DisplayImprovements.S57DisplayImprovements_Max
         Else
-            draw.DisplaySettings.ImprovementsLevel = S57DisplayImprovements.S57DisplayImprovementsNone
+            draw.DisplaySettings.ImprovementsLevel = S57DisplayImprovements.S57DisplayImprovements_Nothing
         End If
 
         S57Control1.Invalidate()
     End Sub
 
     Private Sub BtnCyl_Click(sender As Object, e As EventArgs) Handles BtnCyl.Click
-        draw.ProjectionType = S57Projection.CylindricalProjection
+        draw.ProjectionType = S57Projection.S57Projection_Cylindrical
         S57Control1.Invalidate()
         ' The button for the active projection is disabled. The designer starts with BtnCyl
         ' disabled, which assumes cylindrical is the initial projection.
@@ -201,7 +201,7 @@ Public Class FormEnc
     End Sub
     Private Sub BtnMercator_Click(sender As Object, e As EventArgs) Handles BtnMercator.Click
         Dim temp As Integer = draw.DisplayScale
-        draw.ProjectionType = S57Projection.MercatorProjection
+        draw.ProjectionType = S57Projection.S57Projection_Mercator
         S57Control1.Invalidate()
         BtnCyl.Enabled = True
         BtnMercator.Enabled = False
@@ -210,7 +210,7 @@ Public Class FormEnc
     End Sub
 
     Private Sub BtnTangential_Click(sender As Object, e As EventArgs) Handles BtnTangential.Click
-        draw.ProjectionType = S57Projection.TangentialProjection
+        draw.ProjectionType = S57Projection.S57Projection_Tangential
         S57Control1.Invalidate()
         BtnCyl.Enabled = True
         BtnMercator.Enabled = True

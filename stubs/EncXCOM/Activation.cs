@@ -8,6 +8,7 @@ using System.Collections;
 using System.Collections.Concurrent;
 using System.Linq;
 using System.Reflection;
+using System.Runtime.CompilerServices;
 using System.Runtime.Remoting;
 using System.Runtime.Remoting.Activation;
 using System.Runtime.Remoting.Channels;
@@ -21,6 +22,7 @@ namespace EncXCOM
     {
         const string Scheme = "encx:";
         static readonly ConcurrentDictionary<string, object> objects = new ConcurrentDictionary<string, object>();
+        static readonly ConditionalWeakTable<object, object> proxies = new ConditionalWeakTable<object, object>();
         static int lastId;
         static bool registered;
 
@@ -54,7 +56,7 @@ namespace EncXCOM
             if (declared.IsEnum && !(value is Enum && value.GetType() == declared)) return Enum.ToObject(declared, value);
             if (!standIn && !(declared.IsInterface && !(value is string))) return value;
             var type = declared.IsInterface || declared.IsMarshalByRef ? declared : typeof(MarshalByRefObject);
-            return new StandInProxy(type, value).GetTransparentProxy();
+            return proxies.GetValue(value, v => new StandInProxy(type, v).GetTransparentProxy());
         }
 
         static IMessage Invoke(object target, IMethodCallMessage call)
@@ -93,7 +95,7 @@ namespace EncXCOM
             public readonly object Target;
             public StandInProxy(Type type, object target) : base(type) { Target = target; }
             public string TypeName { get; set; }
-            public bool CanCastTo(Type type, object o) => type.IsInterface || type.IsInstanceOfType(Target);
+            public bool CanCastTo(Type type, object o) => type.IsImport || type.IsInstanceOfType(Target);
             public override IMessage Invoke(IMessage msg) => Activation.Invoke(Target, (IMethodCallMessage)msg);
         }
 

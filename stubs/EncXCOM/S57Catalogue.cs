@@ -1,0 +1,33 @@
+// Stand-in for the chart library's S-57 object classes and attributes: the acronyms the demo data
+// uses, with their names from the S-57 object catalogue and the products they belong to.
+using System.Collections.Generic;
+using System.Runtime.InteropServices;
+using ENCX;
+
+namespace EncXCOM
+{
+    public class S57ObjectClass
+    {
+        static readonly Dictionary<string, string> Names = new Dictionary<string, string>
+        {
+            ["ACHARE"] = "Anchorage area", ["BOYLAT"] = "Buoy, lateral", ["COALNE"] = "Coastline",
+            ["DEPARE"] = "Depth area", ["DEPCNT"] = "Depth contour", ["LIGHTS"] = "Light",
+            ["LNDARE"] = "Land area", ["MIPARE"] = "Military practice area", ["OBSTRN"] = "Obstruction",
+            ["RESARE"] = "Restricted area", ["SOUNDG"] = "Sounding", ["TSSLPT"] = "Traffic separation scheme lane part",
+            ["WRECKS"] = "Wreck", ["CTNARE"] = "Caution area", ["UWTROC"] = "Underwater rock / awash rock",
+            ["M_QUAL"] = "Quality of data", ["M_COVR"] = "Coverage",
+        };
+
+        public string Acronym { get; private set; } = "";
+        public string Description => Names.TryGetValue(Acronym, out string name) ? name : Acronym;
+
+        public void Construct(string acronym)
+        {
+            if (!Names.ContainsKey(acronym)) throw new COMException("Unknown object class " + acronym);
+            Acronym = acronym;
+        }
+
+        /// <summary>The catalogue's classes are in every S-57 product; WVS holds only land and coastline.</summary>
+        public bool IsInProduct(S57Product product) => product != S57Product.PD_WVS || Acronym == "LNDARE" || Acronym == "COALNE";
+    }
+}
