@@ -1,0 +1,160 @@
+using System;
+using System.Drawing;
+using System.IO;
+using System.Threading;
+using System.Windows.Forms;
+using ENCX;
+using EncXControls;
+using NUnit.Framework;
+
+namespace Tests
+{
+    /// <summary>015 S57Control, 008 and 003 through the stand-in's S57Draw.</summary>
+    public class ChartViewTests
+    {
+        static Bitmap Paint(Control control)
+        {
+            var bitmap = new Bitmap(control.Width, control.Height);
+            control.DrawToBitmap(bitmap, new Rectangle(0, 0, control.Width, control.Height));
+            return bitmap;
+        }
+
+        static Color At(Bitmap b, S57Draw draw, double lat, double lon)
+        {
+            GeoPoint g = new GeoPointClass();
+            g.Lat = lat;
+            g.Lon = lon;
+            PixelPoint p = draw.GeoPix.Point(g);
+            return b.GetPixel((int)p.X, (int)p.Y);
+        }
+
+        [Test]
+        public void ControlInitialisedThroughInitPaintsTheChart()
+        {
+            // Overlay handlers of other tests' forms stay on the shared static event.
+            typeof(S57Control).GetField("PaintOverlaysEvent", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Static).SetValue(null, null);
+            Library library = new LibraryClass();
+            S57Manager manager = new S57ManagerClass();
+            manager.OpenSenc(library, "stubs/data/senc_demo");
+            S57Draw draw = new S57DrawClass();
+            draw.SetManager(manager);
+            draw.ProjectionType = S57Projection.S57Projection_Mercator;
+            draw.GridDisplaySettings.Show = false;
+            using (var control = new S57Control { Size = new Size(400, 300) })
+            {
+                control.Init(draw, library.Dongle);
+                Assert.That(draw.GetSize().Width, Is.EqualTo(control.ClientWidth));
+                GeoPoint centre = new GeoPointClass();
+                centre.Lat = 53;
+                centre.Lon = -2;
+                draw.SetPosition(centre, null);
+                draw.SetDisplayScale(5000000, null);
+                using (var bitmap = Paint(control))
+                {
+                    Assert.That(At(bitmap, draw, 52.5, -1.5).ToArgb(), Is.EqualTo(Color.FromArgb(0xE6, 0xD7, 0xA8).ToArgb()), "land");
+                    Assert.That(At(bitmap, draw, 54.3, 1.3).ToArgb(), Is.EqualTo(Color.FromArgb(0xB4, 0xD7, 0xF0).ToArgb()), "sea");
+                }
+            }
+        }
+
+        [Test]
+        public void ClickInEncViewPlacesTheMarkerWhereClicked()
+        {
+            using (var form = (Form)Activator.CreateInstance(Program.Type("EncViewWithCSharp.FormEnc, EncViewWithCSharp"), true))
+            {
+                Program.Call(form, "OnControlMouseClick", null, new MouseEventArgs(MouseButtons.Left, 1, 120, 80, 0));
+                var draw = Program.Field<S57Draw>(form, "m_draw");
+                PixelPoint marker = draw.GeoPix.Point(Program.Field<GeoPoint>(form, "m_geopointLastClicked"));
+                Assert.That(marker.X, Is.EqualTo(120).Within(0.01));
+                Assert.That(marker.Y, Is.EqualTo(80).Within(0.01));
+                Assert.That(draw.GeoPix.PointInView, Is.True);
+                Assert.That(Program.Field<Label>(form, "Label2").Text, Is.EqualTo("Dongle \r\nState DS_NotFound"));
+            }
+        }
+
+        [Test]
+        public void WvsLandColourChangesTheDrawnLand()
+        {
+            using (var form = (Form)Activator.CreateInstance(Program.Type("WVSDemo.FormEnc, WVSDemo"), true))
+            {
+                var draw = Program.Field<S57Draw>(form, "m_draw");
+                var control = Program.Field<S57Control>(form, "S57Control1");
+                Program.Field<ComboBox>(form, "cboWVSElement").Text = "Land";
+                Program.Call(form, "SetSelectedElementColour", 0x00FF0000u);
+                using (var bitmap = Paint(control))
+                    Assert.That(At(bitmap, draw, 52.5, -1.5).ToArgb(), Is.EqualTo(Color.Red.ToArgb()));
+                Program.Field<TrackBar>(form, "trackBar1").Value = 255; // fully transparent land
+                using (var bitmap = Paint(control))
+                    Assert.That(At(bitmap, draw, 52.5, -1.5).ToArgb(), Is.EqualTo(Color.FromArgb(0xB4, 0xD7, 0xF0).ToArgb()));
+            }
+        }
+
+        [TestCase(S57Projection.S57Projection_Cylindrical)]
+        [TestCase(S57Projection.S57Projection_Mercator)]
+        [TestCase(S57Projection.S57Projection_Tangential)]
+        public void GeoToPixelAndBackReturnsThePosition(S57Projection projection)
+        {
+            S57Draw draw = new S57DrawClass();
+            draw.ProjectionType = projection;
+            GeoRect rect = new GeoRectClass();
+            rect.LatN = 57.36; rect.LatS = 50.69; rect.LonW = -9.31; rect.LonE = 2.69;
+            draw.SetPositionAndScale(rect);
+            GeoPoint g = new GeoPointClass();
+            g.Lat = 56.1;
+            g.Lon = -7.25;
+            GeoPoint back = draw.GeoPix.GeoPointFromPixelPoint(draw.GeoPix.Point(g));
+            Assert.That(back.Lat, Is.EqualTo(56.1).Within(1e-6));
+            Assert.That(back.Lon, Is.EqualTo(-7.25).Within(1e-6));
+        }
+
+        [Test]
+        public void WheelClicksStepAlongTheScalesAndStopAtTheEnds()
+        {
+            S57Draw draw = new S57DrawClass();
+            draw.CalculateNewDisplayScale(out bool changed, out int scale, 50000, -2, 0);
+            Assert.That((changed, scale), Is.EqualTo((true, 10000)));
+            draw.CalculateNewDisplayScale(out changed, out scale, 60000, 1, 0);
+            Assert.That((changed, scale), Is.EqualTo((true, 100000)));
+            draw.CalculateNewDisplayScale(out changed, out scale, 500, -1, 0);
+            Assert.That((changed, scale), Is.EqualTo((false, 500)));
+        }
+
+        [Test]
+        public void PanKeepsTheGrabbedPositionUnderTheCursor()
+        {
+            S57Draw draw = new S57DrawClass();
+            PixelSize size = new PixelSizeClass();
+            size.Width = 800; size.Height = 600;
+            draw.SetSize(size);
+            draw.SetDisplayScale(200000, null);
+            PixelPoint grab = new PixelPointClass();
+            grab.X = 100; grab.Y = 500;
+            GeoPoint grabbed = draw.GeoPix.GeoPointFromPixelPoint(grab);
+            PixelPoint cursor = new PixelPointClass();
+            cursor.X = 400; cursor.Y = 200;
+            draw.SetPosition(grabbed, cursor);
+            PixelPoint now = draw.GeoPix.Point(grabbed);
+            Assert.That(now.X, Is.EqualTo(400).Within(0.01));
+            Assert.That(now.Y, Is.EqualTo(200).Within(0.01));
+        }
+
+        [Test]
+        public void CatalogueObserverHearsOfACellAddedToTheSenc()
+        {
+            string senc = Path.Combine(Path.GetTempPath(), "senc-" + Guid.NewGuid());
+            Directory.CreateDirectory(senc);
+            try
+            {
+                S57Manager manager = new S57ManagerClass();
+                manager.OpenSenc(new LibraryClass(), senc);
+                S57CatalogueObserver observer = new S57CatalogueObserverClass();
+                observer.Register(manager);
+                var changed = new ManualResetEventSlim();
+                observer.OnChanged += () => changed.Set();
+                File.Copy("stubs/data/senc_demo/FR4CALA0.000", Path.Combine(senc, "FR4CALA0.000"));
+                Assert.That(changed.Wait(5000), Is.True);
+            }
+            finally { Directory.Delete(senc, true); }
+        }
+    }
+}
