@@ -526,6 +526,60 @@ namespace ENCX
     [InterfaceType(ComInterfaceType.InterfaceIsDual)]
     public interface IS57CellInfo
     {
+
+        [DispId(100)]
+        S57CellIdentifier CellIdentifier { get; }
+
+        [DispId(101)]
+        byte IntendedUsage { get; }
+
+        [DispId(102)]
+        int CompilationScale { get; }
+
+        [DispId(103)]
+        short Agency { get; }
+
+        [DispId(104)]
+        string Country { get; }
+
+        [DispId(105)]
+        string VerticalDatum { get; }
+
+        [DispId(106)]
+        string SoundingDatum { get; }
+
+        [DispId(107)]
+        GeoRect Extent { get; }
+
+        [DispId(108)]
+        System.DateTime IssueDate { get; }
+
+        [DispId(109)]
+        System.DateTime LastChanged { get; }
+
+        [DispId(110)]
+        int Edition { get; }
+
+        [DispId(111)]
+        int LatestUpdate { get; }
+
+        [DispId(112)]
+        System.DateTime PermitExpiryDate { get; }
+
+        [DispId(113)]
+        bool PermitIsSubscription { get; }
+
+        [DispId(114)]
+        int LeastDetailedDisplayScaleToShow_All { get; }
+
+        [DispId(115)]
+        int LeastDetailedDisplayScaleToShow_GroupOne { get; }
+
+        [DispId(116)]
+        int LeastDetailedDisplayScaleToShow_Coverage { get; }
+
+        [DispId(117)]
+        string LongFileName { get; }
     }
 
     [ComImport]
@@ -540,6 +594,18 @@ namespace ENCX
     [InterfaceType(ComInterfaceType.InterfaceIsDual)]
     public interface IS57FeatureInfo
     {
+
+        [DispId(100)]
+        S57FeatureIdentifier FeatureID { get; }
+
+        [DispId(101)]
+        S57ObjectClass ObjectClass { get; }
+
+        [DispId(102)]
+        S57FeatureIdentifiers Slaves { get; }
+
+        [DispId(103)]
+        S57AttributeValues Attributes { get; }
     }
 
     [ComImport]
@@ -601,6 +667,25 @@ namespace ENCX
     [ComImport]
     [Guid("CB25F6C7-7CB6-11E1-8889-0024E84637BE")]
     public interface S57FeatureSounding : IS57FeatureSounding
+    {
+    }
+    [ComImport]
+    [Guid("CB25F6C8-7CB6-11E1-8889-0024E84637BE")]
+    [TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    [InterfaceType(ComInterfaceType.InterfaceIsDual)]
+    public interface IS57AttributeValue
+    {
+
+        [DispId(100)]
+        S57Attribute Attribute { get; }
+
+        [DispId(101)]
+        string Value { get; }
+    }
+
+    [ComImport]
+    [Guid("CB25F6C8-7CB6-11E1-8889-0024E84637BE")]
+    public interface S57AttributeValue : IS57AttributeValue
     {
     }
 }

@@ -227,6 +227,12 @@ namespace ENCX
     {
         [DispId(4), MethodImpl(MethodImplOptions.InternalCall)]
         bool IsInProduct([In] S57Product Product);
+
+        [DispId(100)]
+        string Acronym { get; }
+
+        [DispId(101)]
+        string Name { get; }
     }
 
     [ComImport, Guid("CB25F636-7CB6-11E1-8889-0024E84637BE"), TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
@@ -262,6 +268,12 @@ namespace ENCX
         [DispId(4), TypeLibFunc(TypeLibFuncFlags.FRestricted | TypeLibFuncFlags.FHidden), MethodImpl(MethodImplOptions.InternalCall)]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         uint Address();
+
+        [DispId(100)]
+        string CellName { get; }
+
+        [DispId(101)]
+        S57Product Product { get; }
     }
 
     [ComImport, Guid("CB25F638-7CB6-11E1-8889-0024E84637BE"), TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]

@@ -520,6 +520,18 @@ namespace ENCX
         [DispId(12)]
         [return: MarshalAs(UnmanagedType.BStr)]
         string ToStringEx();
+
+        [DispId(100)]
+        short Agency { get; }
+
+        [DispId(101)]
+        int FIDN { get; }
+
+        [DispId(102)]
+        short FIDS { get; }
+
+        [DispId(103)]
+        S57CellIdentifier CellIdentifier { get; }
     }
     
     /// <summary>
@@ -607,5 +619,8 @@ namespace ENCX
         /// </summary>
         [DispId(4)]
         void SetObjectFilter([In, MarshalAs(UnmanagedType.Interface)] S57ObjectClassCollection ObjectClassCollection, [In] bool bInclude);
+
+        [DispId(100)]
+        S57FeatureIdentifiers Results { get; }
     }
 }

@@ -108,6 +108,9 @@ namespace ENCX
 		[return: ComAliasName("ENCX.ULONG_PTR")]
 
 		uint Address();
+
+		[DispId(100)]
+		S57ProductAndUsages InstalledProducts { get; }
 	}
 
 	/// <summary>
@@ -135,6 +138,15 @@ namespace ENCX
 		[return: ComAliasName("ENCX.ULONG_PTR")]
 
 		uint Address();
+
+		[DispId(100)]
+		string SencPath { get; set; }
+
+		[DispId(101)]
+		bool ReadOnly { get; set; }
+
+		[DispId(102)]
+		S57ColourValues ColourValues { get; set; }
 	}
 
 	[ComImport]
@@ -153,6 +165,12 @@ namespace ENCX
 		[return: ComAliasName("ENCX.ULONG_PTR")]
 
 		uint Address();
+
+		[DispId(100)]
+		string Acronym { get; }
+
+		[DispId(101)]
+		string Description { get; }
 	}
 
 	[ComImport]
@@ -201,6 +219,12 @@ namespace ENCX
 		[return: ComAliasName("ENCX.ULONG_PTR")]
 
 		uint Address();
+
+		[DispId(100)]
+		S57Product Product { get; set; }
+
+		[DispId(101)]
+		byte IntendedUsage { get; set; }
 	}
 
 	[ComImport]

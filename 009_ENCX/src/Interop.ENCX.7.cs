@@ -165,6 +165,12 @@ namespace ENCX {
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(4)]
         public virtual extern bool IsInProduct([System.Runtime.InteropServices.In()] S57Product Product);
+
+        [System.Runtime.InteropServices.DispIdAttribute(100)]
+        public virtual extern string Acronym { get; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(101)]
+        public virtual extern string Name { get; }
     }
     
     /// <summary>
@@ -242,6 +248,12 @@ namespace ENCX {
         [System.Runtime.InteropServices.TypeLibFuncAttribute(System.Runtime.InteropServices.TypeLibFuncFlags.FRestricted | System.Runtime.InteropServices.TypeLibFuncFlags.FHidden)]
         [return: System.Runtime.InteropServices.ComAliasNameAttribute("ENCX.ULONG_PTR")]
         public virtual extern uint Address();
+
+        [System.Runtime.InteropServices.DispIdAttribute(100)]
+        public virtual extern string CellName { get; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(101)]
+        public virtual extern S57Product Product { get; }
     }
     
     /// <summary>

@@ -40,5 +40,17 @@ namespace ENCX {
         [DispId(12)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string ToStringEx();
+
+        [DispId(100)]
+        public virtual extern short Agency { get; }
+
+        [DispId(101)]
+        public virtual extern int FIDN { get; }
+
+        [DispId(102)]
+        public virtual extern short FIDS { get; }
+
+        [DispId(103)]
+        public virtual extern S57CellIdentifier CellIdentifier { get; }
     }
 }

@@ -27,5 +27,8 @@ namespace ENCX {
         // Hidden attribute(s) added to the method.
         [DispId(4)]
         public virtual extern void SetObjectFilter([In()][MarshalAs(UnmanagedType.Interface)] S57ObjectClassCollection ObjectClassCollection, [In()] bool bInclude);
+
+        [DispId(100)]
+        public virtual extern S57FeatureIdentifiers Results { get; }
     }
 }

@@ -98,5 +98,8 @@ namespace ENCX {
         [TypeLibFunc((System.Runtime.InteropServices.TypeLibFuncFlags.FRestricted | System.Runtime.InteropServices.TypeLibFuncFlags.FHidden))]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         public virtual extern uint Address();
+
+        [DispId(100)]
+        public virtual extern S57ProductAndUsages InstalledProducts { get; }
     }
 }

@@ -17,5 +17,14 @@ namespace ENCX {
         [TypeLibFunc((System.Runtime.InteropServices.TypeLibFuncFlags.FRestricted | System.Runtime.InteropServices.TypeLibFuncFlags.FHidden))]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         public virtual extern uint Address();
+
+        [DispId(100)]
+        public virtual extern string SencPath { get; set; }
+
+        [DispId(101)]
+        public virtual extern bool ReadOnly { get; set; }
+
+        [DispId(102)]
+        public virtual extern S57ColourValues ColourValues { get; set; }
     }
 }

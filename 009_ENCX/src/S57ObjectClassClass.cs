@@ -25,5 +25,11 @@ namespace ENCX {
         [TypeLibFunc((System.Runtime.InteropServices.TypeLibFuncFlags.FRestricted | System.Runtime.InteropServices.TypeLibFuncFlags.FHidden))]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         public virtual extern uint Address();
+
+        [DispId(100)]
+        public virtual extern string Acronym { get; }
+
+        [DispId(101)]
+        public virtual extern string Description { get; }
     }
 }

@@ -16,5 +16,11 @@ namespace ENCX {
         [TypeLibFunc((System.Runtime.InteropServices.TypeLibFuncFlags.FRestricted | System.Runtime.InteropServices.TypeLibFuncFlags.FHidden))]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         public virtual extern uint Address();
+
+        [DispId(100)]
+        public virtual extern S57Product Product { get; set; }
+
+        [DispId(101)]
+        public virtual extern byte IntendedUsage { get; set; }
     }
 }

@@ -79,17 +79,17 @@ namespace EncFeatureProperties
         {
             switch (product)
             {
-                case ENCX.S57Product.eS57ProductENC:
+                case ENCX.S57Product.PD_ENC:
                     return "ENC";
-                case ENCX.S57Product.eS57ProductIENC:
+                case ENCX.S57Product.PD_IENC:
                     return "IENC";
-                case ENCX.S57Product.eS57ProductWVS:
+                case ENCX.S57Product.PD_WVS:
                     return "WVS";
-                case ENCX.S57Product.eS57ProductPENC:
+                case ENCX.S57Product.PD_PENC:
                     return "PENC";
-                case ENCX.S57Product.eS57ProductAIO:
+                case ENCX.S57Product.PD_AIO:
                     return "AIO";
-                case ENCX.S57Product.eS57ProductBENC:
+                case ENCX.S57Product.PD_BENC:
                     return "BENC";
                 default:
                     return "Unknown";
@@ -99,17 +99,17 @@ namespace EncFeatureProperties
         private ENCX.S57Product ProductFromString(string s)
         {
             if (s == "ENC")
-                return ENCX.S57Product.eS57ProductENC;
+                return ENCX.S57Product.PD_ENC;
             else if (s == "IENC")
-                return ENCX.S57Product.eS57ProductIENC;
+                return ENCX.S57Product.PD_IENC;
             else if (s == "WVS")
-                return ENCX.S57Product.eS57ProductWVS;
+                return ENCX.S57Product.PD_WVS;
             else if (s == "PENC")
-                return ENCX.S57Product.eS57ProductPENC;
+                return ENCX.S57Product.PD_PENC;
             else if (s == "AIO")
-                return ENCX.S57Product.eS57ProductAIO;
+                return ENCX.S57Product.PD_AIO;
             else if (s == "BENC")
-                return ENCX.S57Product.eS57ProductBENC;
+                return ENCX.S57Product.PD_BENC;
             else
                 throw new ArgumentException("Unexpected product (" + s + ")");
         }
@@ -126,7 +126,7 @@ namespace EncFeatureProperties
                 geoRect.LonW = -180.0;
                 geoRect.LonE = 180.0;
 
-                ENCX.S57Products products = _manager.InstalledProducts;
+                ENCX.S57ProductAndUsages products = _manager.InstalledProducts;
 
                 ENCX.S57CellIdentifiers cellIdentifiers = _manager.Cells(products, geoRect);
                 foreach (ENCX.S57CellIdentifier cellIdentifier in cellIdentifiers)
@@ -251,19 +251,19 @@ namespace EncFeatureProperties
                 string smqgeom;
                 switch (geom)
                 {
-                    case ENCX.S57FeatureGeometry.eS57FeatureArea:
+                    case ENCX.S57FeatureGeometry.FG_Area:
                         smqgeom = "Area";
                         break;
-                    case ENCX.S57FeatureGeometry.eS57FeatureLine:
+                    case ENCX.S57FeatureGeometry.FG_Line:
                         smqgeom = "Line";
                         break;
-                    case ENCX.S57FeatureGeometry.eS57FeatureNone:
+                    case ENCX.S57FeatureGeometry.FG_None:
                         smqgeom = "None";
                         break;
-                    case ENCX.S57FeatureGeometry.eS57FeaturePoint:
+                    case ENCX.S57FeatureGeometry.FG_Point:
                         smqgeom = "Point";
                         break;
-                    case ENCX.S57FeatureGeometry.eS57FeatureSounding:
+                    case ENCX.S57FeatureGeometry.FG_Sounding:
                         smqgeom = "Sounding";
                         break;
                     default:
@@ -272,12 +272,12 @@ namespace EncFeatureProperties
                 }
 
                 var products = new List<string>();
-                if (featureInfo.ObjectClass.IsInProduct(ENCX.S57Product.eS57ProductENC))
-                    products.Add(ToString(ENCX.S57Product.eS57ProductENC));
-                if (featureInfo.ObjectClass.IsInProduct(ENCX.S57Product.eS57ProductIENC))
-                    products.Add(ToString(ENCX.S57Product.eS57ProductIENC));
-                if (featureInfo.ObjectClass.IsInProduct(ENCX.S57Product.eS57ProductWVS))
-                    products.Add(ToString(ENCX.S57Product.eS57ProductWVS));
+                if (featureInfo.ObjectClass.IsInProduct(ENCX.S57Product.PD_ENC))
+                    products.Add(ToString(ENCX.S57Product.PD_ENC));
+                if (featureInfo.ObjectClass.IsInProduct(ENCX.S57Product.PD_IENC))
+                    products.Add(ToString(ENCX.S57Product.PD_IENC));
+                if (featureInfo.ObjectClass.IsInProduct(ENCX.S57Product.PD_WVS))
+                    products.Add(ToString(ENCX.S57Product.PD_WVS));
 
                 textBoxObjectClass.Text = featureInfo.FeatureID.ToString() + "\r\n" +
                                           "Geometry: " + smqgeom + "\r\n" +
@@ -290,9 +290,9 @@ namespace EncFeatureProperties
                     var it = listAttributes.Items.Add(attributeValue.Attribute.Acronym);
                     it.SubItems.Add(attributeValue.Attribute.Name);
                     it.SubItems.Add(attributeValue.Value);
-                    it.SubItems.Add(attributeValue.Attribute.IsInProduct(ENCX.S57Product.eS57ProductENC) ? "Yes" : "No");
-                    it.SubItems.Add(attributeValue.Attribute.IsInProduct(ENCX.S57Product.eS57ProductIENC) ? "Yes" : "No");
-                    it.SubItems.Add(attributeValue.Attribute.IsInProduct(ENCX.S57Product.eS57ProductWVS) ? "Yes" : "No");
+                    it.SubItems.Add(attributeValue.Attribute.IsInProduct(ENCX.S57Product.PD_ENC) ? "Yes" : "No");
+                    it.SubItems.Add(attributeValue.Attribute.IsInProduct(ENCX.S57Product.PD_IENC) ? "Yes" : "No");
+                    it.SubItems.Add(attributeValue.Attribute.IsInProduct(ENCX.S57Product.PD_WVS) ? "Yes" : "No");
                 }
             }
 

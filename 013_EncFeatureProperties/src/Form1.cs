@@ -9,6 +9,16 @@ namespace EncFeatureProperties
         {
             // Creates the controls and hooks up the list-selection and folder-button handlers.
             InitializeComponent();
+
+            // Opens the SENC of the settings; the cells list is filled when the catalogue
+            // observer reports the opened SENC.
+            _lib = new ENCX.LibraryClass();
+            _lib.Construct("", "");
+            _manager = new ENCX.S57ManagerClass();
+            _catNotify = new ENCX.S57CatalogueObserverClass();
+            _catNotify.Register(_manager);
+            _catNotify.OnChanged += OnCellsChanged;
+            BuildCellsList(SencPath());
         }
     }
 }

@@ -5,6 +5,7 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Linq;
 using System.Runtime.InteropServices;
 using ENCX;
 
@@ -22,6 +23,45 @@ namespace EncXCOM
 
         public void OpenSenc(Library library, string sencFolder) => OpenSencAndWVS(library, sencFolder, "");
 
+        public void OpenSenc2(Library library, S57ManagerInitialisationData data) => OpenSenc(library, data.SencPath);
+
+        /// <summary>The products and usages of the installed cells.</summary>
+        public S57ProductAndUsages InstalledProducts
+        {
+            get
+            {
+                var all = new S57ProductAndUsages();
+                foreach (var pu in CellList.Select(c => new { P = S57CellIdentifier.ProductOf(c), U = (byte)c.GetInt("USAGE") }).Distinct())
+                    all.Add(new S57ProductAndUsage { Product = pu.P, IntendedUsage = pu.U });
+                return all;
+            }
+        }
+
+        /// <summary>The cells of the given products and usages whose extent meets the rectangle.</summary>
+        public S57CellIdentifiers Cells(S57ProductAndUsages productAndUsages, GeoRect rect)
+        {
+            var wanted = productAndUsages.Items.Cast<S57ProductAndUsage>().ToList();
+            var ids = new S57CellIdentifiers();
+            foreach (var c in CellList)
+            {
+                var e = c.Extent;
+                bool usage = wanted.Any(w => w.Product == S57CellIdentifier.ProductOf(c) && w.IntendedUsage == c.GetInt("USAGE"));
+                if (usage && e[0] <= rect.LatN && e[1] >= rect.LatS && e[2] <= rect.LonE && e[3] >= rect.LonW)
+                    ids.Items.Add(S57CellIdentifier.Of(c));
+            }
+            return ids;
+        }
+
+        Cell Find(S57CellIdentifier id) => CellList.FirstOrDefault(c => c.Name == id.CellName && S57CellIdentifier.ProductOf(c) == id.Product)
+            ?? throw new COMException("Cell not in the SENC: " + id.CellName);
+
+        Feature Find(S57FeatureIdentifier id) => Find(id.CellIdentifier).Features.FirstOrDefault(id.Is)
+            ?? throw new COMException("Feature not in the SENC: " + id);
+
+        public S57CellInfo CellInfo(S57CellIdentifier id) => new S57CellInfo(Find(id));
+        public S57FeatureInfo FeatureInfo(S57FeatureIdentifier id) => new S57FeatureInfo(Find(id));
+        public S57FeatureGeometry Geometry(S57FeatureIdentifier id) => Find(id).Geometry;
+
         public void OpenSencAndWVS(Library library, string sencFolder, string wvsFileOrFolder)
         {
             string folder = Paths.Resolve(sencFolder);
@@ -34,6 +74,7 @@ namespace EncXCOM
             SencFolder = folder;
             Shoreline = ShorelineElement.Read(wvs);
             CellList = Cell.ReadSenc(folder);
+            Notify();
             watcher?.Dispose();
             watcher = null;
             if (!string.IsNullOrEmpty(folder))
@@ -51,7 +92,12 @@ namespace EncXCOM
         public void Reload()
         {
             try { CellList = Cell.ReadSenc(SencFolder); }
-            catch (IOException) { return; } // a file still being written; its own event follows
+            catch (Exception e) when (e is IOException || e is FormatException) { return; } // a file still being written: its own event follows
+            Notify();
+        }
+
+        void Notify()
+        {
             lock (Observers)
                 foreach (var o in Observers) o.OnChanged.Raise();
         }

@@ -84,4 +84,32 @@ namespace EncXCOM
     {
         public PaletteType PalType { get; set; } = PaletteType.PalDay;
     }
+
+    /// <summary>A colour of the presentation library by its token, such as DEPIT.</summary>
+    public class S57Colour
+    {
+        public string Name { get; private set; }
+        public void Construct(string name) => Name = name;
+    }
+
+    public class S57ColourValue
+    {
+        public S57Colour Colour { get; private set; }
+        public uint Day, Twilight, Night;
+
+        public void Construct(S57Colour colour, uint rgbDay, uint rgbTwilight, uint rgbNight)
+        {
+            Colour = colour;
+            Day = rgbDay;
+            Twilight = rgbTwilight;
+            Night = rgbNight;
+        }
+    }
+
+    public class S57ColourValues : Collection
+    {
+        public void Add(S57ColourValue value) => Items.Add(value);
+        public void Remove(int index) => Items.RemoveAt(index);
+        public void Clear() => Items.Clear();
+    }
 }

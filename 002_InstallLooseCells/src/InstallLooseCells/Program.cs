@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Linq;
 using ManageENC;
 using System.Threading;
 
@@ -8,6 +9,35 @@ namespace InstallLooseCells
 {
     class Program
     {
+        /// <summary>
+        /// Installs every cell file found under the folder given as the first argument, base cells
+        /// (.000) before their updates (.001, .002, ...).
+        /// </summary>
+        static void Main(string[] args)
+        {
+            if (args.Length == 0)
+            {
+                Console.WriteLine("Usage: InstallLooseCells FOLDER");
+                return;
+            }
+            DirectoryInfo root = new DirectoryInfo(args[0]);
+            if (!root.Exists)
+            {
+                Console.WriteLine("Folder not found: " + root.FullName);
+                return;
+            }
+
+            List<FileInfo> files = new List<FileInfo>();
+            CollectCellFiles(files, root);
+
+            Manager installer = new Manager();
+            installer.OnMessage += OnMessage;
+            installer.OnProgress += OnProgress;
+            installer.OnFinished += OnFinished;
+            foreach (FileInfo cellFile in files.OrderBy(NumberFromExt))
+                InstallCell(installer, cellFile);
+        }
+
         /// <summary>
         /// Adds matches to the caller's list, each folder's files before its subfolders, depth
         /// first. An unreadable folder throws and ends the whole scan.
