@@ -202,24 +202,24 @@ namespace EncFeaturesAtPoint
                 
                 switch (_htmlGenerator.ProcessEvent(id))
                 {
-                    case ENCX.HTMLAction.HTMLActionHTML:
+                    case ENCX.HTMLAction.SHA_MightBeUrl:
                         GoToUrl(id);
                         break;
 
-                    case ENCX.HTMLAction.HTMLActionHome:
-                    case ENCX.HTMLAction.HTMLActionNewPosition:
+                    case ENCX.HTMLAction.SHA_GoHome:
+                    case ENCX.HTMLAction.SHA_UpdatePagesAndGoHome:
                         GoHome();
                         break;
 
-                    case ENCX.HTMLAction.HTMLActionBack:
+                    case ENCX.HTMLAction.SHA_GoBack:
                         GoBack();
                         break;
 
-                    case ENCX.HTMLAction.HTMLActionForward:
+                    case ENCX.HTMLAction.SHA_GoForward:
                         GoForward();
                         break;
 
-                    case ENCX.HTMLAction.HTMLActionReload:
+                    case ENCX.HTMLAction.SHA_UpdatePagesAndReloadCurrentPage:
                         // Guards the -1 index left by a failed SetPosition.
                         if (_browserHistoryCurrent >= 0 && _browserHistoryCurrent < _browserHistory.Count)
                         {

@@ -244,6 +244,35 @@ namespace EncFeaturesAtPoint
             return System.IO.Path.Combine(Environment.Is64BitOperatingSystem ? Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86) : Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles), "ENCX SDK", "senc_demo"); 
         }
 
+        /// <summary>
+        /// Opens the SENC of the SencPath setting (else the default folder) on the Humber, and
+        /// wires the control, the observers, the click and the page browser to this form.
+        /// </summary>
+        private void InitializeENCXControl()
+        {
+            m_lib.Construct("", "");
+            string sencPath = System.Configuration.ConfigurationManager.AppSettings["SencPath"];
+            textSencPath.Text = string.IsNullOrWhiteSpace(sencPath) ? DefaultSencPath() : sencPath;
+            OpenSenc(textSencPath.Text);
+            m_draw.SetManager(m_senc);
+
+            var newPosition = new ENCX.GeoRect();
+            newPosition.LatN = 53.8;
+            newPosition.LonW = -0.45;
+            newPosition.LatS = 53.55;
+            newPosition.LonE = 0.15;
+            m_draw.SetPositionAndScale(newPosition);
+            S57Control1.Init(m_draw, m_lib.Dongle);
+
+            m_notify.Register(m_lib.Dongle);
+            m_notify.OnDongleChangeEvt += m_notify_OnDongleChangeEvt;
+            m_catOb.Register(m_senc);
+            m_catOb.OnChanged += CatChanged;
+            S57Control1.MouseClick += OnControlMouseClick;
+            _featuresAtPoint.Browser = webBrowser1;
+            UpdateDongleLabel();
+        }
+
         private void OpenSenc(string sencPath)
         {
             try
