@@ -1,6 +1,7 @@
 using System;
 using System.Diagnostics;
 using System.IO;
+using System.Linq;
 using System.Reflection;
 using NUnit.Framework;
 
@@ -24,7 +25,8 @@ namespace Tests
         public static object Call(object target, string method, params object[] args)
         {
             var type = target as Type ?? target.GetType();
-            return type.GetMethod(method, All).Invoke(target is Type ? null : target, args);
+            var m = type.GetMethods(All).Where(x => x.Name == method && x.GetParameters().Length == args.Length).OrderBy(x => x.DeclaringType == type ? 0 : 1).First();
+            return m.Invoke(target is Type ? null : target, args);
         }
 
         public static T Field<T>(object target, string name) => (T)target.GetType().GetField(name, All).GetValue(target);

@@ -97,7 +97,7 @@ namespace EncDisplaySettings
             S57ObjectClass s57SoundingsClass = new S57ObjectClass();
             s57SoundingsClass.Construct("SOUNDG");
             s57DisplaySettings.SetScaminForObjectClass(s57SoundingsClass, 10000000);
-            s57DisplaySettings.ImprovementsLevel = S57DisplayImprovements.S57DisplayImprovementsDepth;
+            s57DisplaySettings.ImprovementsLevel = S57DisplayImprovements.S57DisplayImprovements_Level1;
 
             using (Graphics graphics = CreateGraphics())
             {
@@ -126,14 +126,14 @@ namespace EncDisplaySettings
             toolStripMenuItemDepthZone8.Checked = s57DisplaySettings.NumDepthZones == 8;
             // Depth units, text and sounding decluttering are not set above, so these checks show
             // the library's initial values.
-            toolStripMenuItemDepthUnitsMECDIS.Checked = s57DisplaySettings.DepthDisplayUnits == S57DepthDisplayUnits.S57DepthDisplayUnitsMECDIS;
-            toolStripMenuItemDepthUnitsM.Checked = s57DisplaySettings.DepthDisplayUnits == S57DepthDisplayUnits.S57DepthDisplayUnitsMetres;
-            toolStripMenuItemDepthUnitsF.Checked = s57DisplaySettings.DepthDisplayUnits == S57DepthDisplayUnits.S57DepthDisplayUnitsFeet;
+            toolStripMenuItemDepthUnitsMECDIS.Checked = s57DisplaySettings.DepthDisplayUnits == S57DepthDisplayUnits.DDU_MetresECDIS;
+            toolStripMenuItemDepthUnitsM.Checked = s57DisplaySettings.DepthDisplayUnits == S57DepthDisplayUnits.DDU_Metres;
+            toolStripMenuItemDepthUnitsF.Checked = s57DisplaySettings.DepthDisplayUnits == S57DepthDisplayUnits.DDU_Feet;
             toolStripMenuItemZoomFactor2.Checked = s57DisplaySettings.CompilationScaleZoomFactor == 2;
             toolStripMenuItemZoomFactor5.Checked = s57DisplaySettings.CompilationScaleZoomFactor == 5;
             toolStripMenuItemZoomFactor10.Checked = s57DisplaySettings.CompilationScaleZoomFactor == 10;
             // Declutter display
-            bool isDeclutter = (s57DisplaySettings.ImprovementsLevel != S57DisplayImprovements.S57DisplayImprovementsNone);
+            bool isDeclutter = (s57DisplaySettings.ImprovementsLevel != S57DisplayImprovements.S57DisplayImprovements_Nothing);
             // True at start, because ImprovementsLevel was set to the depth level above.
             declutterToolStripMenuItem.Checked = isDeclutter;
             declutterTextToolStripMenuItem.Checked = s57DisplaySettings.DeclutterText;
@@ -288,7 +288,7 @@ namespace EncDisplaySettings
 
         private void toolStripMenuItemDepthUnitsMECDIS_Click(object sender, EventArgs e)
         {
-            m_s57draw.DisplaySettings.DepthDisplayUnits = S57DepthDisplayUnits.S57DepthDisplayUnitsMECDIS;
+            m_s57draw.DisplaySettings.DepthDisplayUnits = S57DepthDisplayUnits.DDU_MetresECDIS;
             toolStripMenuItemDepthUnitsMECDIS.Checked = true;
             toolStripMenuItemDepthUnitsM.Checked = false;
             toolStripMenuItemDepthUnitsF.Checked = false;
@@ -297,7 +297,7 @@ namespace EncDisplaySettings
 
         private void toolStripMenuItemDepthUnitsM_Click(object sender, EventArgs e)
         {
-            m_s57draw.DisplaySettings.DepthDisplayUnits = S57DepthDisplayUnits.S57DepthDisplayUnitsMetres;
+            m_s57draw.DisplaySettings.DepthDisplayUnits = S57DepthDisplayUnits.DDU_Metres;
             toolStripMenuItemDepthUnitsMECDIS.Checked = false;
             toolStripMenuItemDepthUnitsM.Checked = true;
             toolStripMenuItemDepthUnitsF.Checked = false;
@@ -306,7 +306,7 @@ namespace EncDisplaySettings
 
         private void toolStripMenuItemDepthUnitsF_Click(object sender, EventArgs e)
         {
-            m_s57draw.DisplaySettings.DepthDisplayUnits = S57DepthDisplayUnits.S57DepthDisplayUnitsFeet;
+            m_s57draw.DisplaySettings.DepthDisplayUnits = S57DepthDisplayUnits.DDU_Feet;
             toolStripMenuItemDepthUnitsMECDIS.Checked = false;
             toolStripMenuItemDepthUnitsM.Checked = false;
             toolStripMenuItemDepthUnitsF.Checked = true;
@@ -359,8 +359,8 @@ namespace EncDisplaySettings
         {
             // Any level other than None counts as on. Turning it on again always selects the depth
             // level.
-            bool isDeclutter = (m_s57draw.DisplaySettings.ImprovementsLevel != S57DisplayImprovements.S57DisplayImprovementsNone);
-            m_s57draw.DisplaySettings.ImprovementsLevel = isDeclutter ? S57DisplayImprovements.S57DisplayImprovementsNone : S57DisplayImprovements.S57DisplayImprovementsDepth;
+            bool isDeclutter = (m_s57draw.DisplaySettings.ImprovementsLevel != S57DisplayImprovements.S57DisplayImprovements_Nothing);
+            m_s57draw.DisplaySettings.ImprovementsLevel = isDeclutter ? S57DisplayImprovements.S57DisplayImprovements_Nothing : S57DisplayImprovements.S57DisplayImprovements_Level1;
             declutterToolStripMenuItem.Checked = !isDeclutter;
             Invalidate();
         }
