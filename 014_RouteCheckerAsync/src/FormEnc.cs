@@ -329,6 +329,55 @@ namespace RouteCheckerAsync
 			Application.Run(new FormEnc());
 		}
 
+		/// <summary>
+		/// Opens the SENC and the shoreline on the Humber, makes the route and its checker, and
+		/// wires the control, the observers and the area list to this form.
+		/// </summary>
+		private void InitializeENCXControl()
+		{
+			m_lib = new LibraryClass();
+			m_senc = new S57ManagerClass();
+			m_draw = new S57DrawClass();
+			m_routeCheck = new RouteCheckClass();
+			m_dongleNotify = new DongleObserverClass();
+			m_catNotify = new S57CatalogueObserverClass();
+			m_lastPointsClicked = new GeoPointsClass();
+			try
+			{
+				m_lib.Construct("", "");
+				m_senc.OpenSencAndWVS(m_lib, SencPath, WVSFilePath);
+			}
+			catch (Exception e)
+			{
+				MessageBox.Show("Error when opening SENC: " + e.ToString());
+			}
+			m_draw.SetManager(m_senc);
+			m_draw.DisplaySettings.SafetyContourMetres = (double)safetyContourCtrl.Value;
+			GeoRect newPosition = new GeoRectClass();
+			newPosition.LatN = 53.8;
+			newPosition.LonW = -0.45;
+			newPosition.LatS = 53.55;
+			newPosition.LonE = 0.15;
+			m_draw.SetPositionAndScale(newPosition);
+			S57Control1.Init(m_draw, m_lib.Dongle);
+
+			m_routeCheck.OnCheckComplete += OnRouteCheckComplete;
+			m_routeCheck.OnCheckFailed += OnRouteCheckFailed;
+			m_dongleNotify.Register(m_lib.Dongle);
+			m_dongleNotify.OnDongleChangeEvt += m_notify_OnDongleChangeEvt;
+			m_catNotify.Register(m_senc);
+			m_catNotify.OnChanged += m_catNotify_OnChanged;
+			S57Control1.MouseDoubleClick += OnControlMouseDoubleClick;
+			S57Control1.MouseMove += S57Control1_MouseMove;
+			S57Control.PaintOverlaysEvent += OnPaintOverlays;
+
+			// ProcessCheckRouteResult looks every reported area type up in this list.
+			foreach (AreaType areaType in Enum.GetValues(typeof(AreaType)))
+				checkedLBAreas.Items.Add(areaType, true);
+			checkedLBAreas.ItemCheck += CheckedLBAreas_ItemCheck;
+			UpdateDongleLabel();
+		}
+
 		protected override void OnLoad(EventArgs e)
 		{
 			base.OnLoad(e);
@@ -510,7 +559,7 @@ namespace RouteCheckerAsync
 			m_routeCheckTimer = Stopwatch.StartNew();
 			// The safety contour is read from the display settings at the time of this call, so it
 			// has to be set before CheckRoute runs.
-			m_routeCheck.BeginCheck(m_lastPointsClicked, GeoLineType.glGreatCircle, m_draw.DisplaySettings.SafetyContourMetres, m_safetyDistance, m_senc);
+			m_routeCheck.BeginCheck(m_lastPointsClicked, GeoLineType.GL_GreatCircle, m_draw.DisplaySettings.SafetyContourMetres, m_safetyDistance, m_senc);
 		}
 		private void OnRouteCheckComplete(string xml)
     {
@@ -788,7 +837,7 @@ namespace RouteCheckerAsync
 		private void PaintLeg(Graphics graphics, Pen pen, GeoPoint start, GeoPoint end)
 		{
 			GeoLine line = new GeoLineClass();
-			line.LineType = GeoLineType.glGreatCircle;
+			line.LineType = GeoLineType.GL_GreatCircle;
 			line.Point1 = start;
 			line.Point2 = end;
 

@@ -79,10 +79,10 @@ namespace EncXCOM
         public void SetPoint1(double lat, double lon) => Point1 = new GeoPoint(lat, lon);
         public void SetPoint2(double lat, double lon) => Point2 = new GeoPoint(lat, lon);
 
-        /// <summary>Points along the line, at most about a kilometre apart.</summary>
-        public IEnumerable<GeoPoint> Densify()
+        /// <summary>Points along the line, at most about the given metres apart.</summary>
+        public IEnumerable<GeoPoint> Densify(double step = 1000)
         {
-            int n = Math.Max(1, Math.Min(2000, (int)(Distance(Point1, Point2) / 1000)));
+            int n = Math.Max(1, Math.Min(20000, (int)Math.Ceiling(Distance(Point1, Point2) / step)));
             for (int i = 0; i <= n; i++)
                 yield return LineType == GeoLineType.GL_Rhumb ? Rhumb(Point1, Point2, (double)i / n) : GreatCircle(Point1, Point2, (double)i / n);
         }

@@ -124,6 +124,22 @@ namespace EncXCOM
             allowed = newScale != oldScale && Math.Abs(newScale - oldScale) >= smallestChange;
         }
 
+        /// <summary>The highlighted feature (and sounding depth); none after a clear with no feature.</summary>
+        public S57FeatureIdentifier Highlighted { get; private set; }
+        public double? HighlightedDepth { get; private set; }
+
+        public void HighlightFeature(S57FeatureIdentifier id, bool clear)
+        {
+            Highlighted = id;
+            HighlightedDepth = null;
+        }
+
+        public void HighlightSounding(S57FeatureIdentifier id, double depthMetres, bool clear)
+        {
+            Highlighted = id;
+            HighlightedDepth = depthMetres;
+        }
+
         public void AdjustAreaSymbolOffsets(int cx, int cy)
         {
             AreaSymbolOffsetX += cx;
@@ -134,11 +150,18 @@ namespace EncXCOM
         public bool DepthAtPoint(PixelPoint pixel, out double depthInMetres)
         {
             var geo = GeoPix.GeoPointFromPixelPoint(pixel);
-            var area = (Manager?.CellList ?? new List<Cell>()).OrderByDescending(c => c.GetInt("USAGE"))
-                .SelectMany(c => c.Features).FirstOrDefault(f => f.ObjectClass == "DEPARE" && f.Geometry == S57FeatureGeometry.FG_Area && Contains(f.Points, geo.Lat, geo.Lon));
-            depthInMetres = area == null ? 0 : double.Parse(area.Attribute("DRVAL1") ?? "0", CultureInfo.InvariantCulture);
+            var area = DepthAreaAt(Manager?.CellList ?? new List<Cell>(), geo.Lat, geo.Lon);
+            depthInMetres = area == null ? 0 : LeastDepth(area);
             return area != null;
         }
+
+        public static double LeastDepth(Feature depthArea) => double.Parse(depthArea.Attribute("DRVAL1") ?? "0", CultureInfo.InvariantCulture);
+
+        /// <summary>The shallowest depth area at the position in the most detailed cell that has one there.</summary>
+        public static Feature DepthAreaAt(List<Cell> cells, double lat, double lon) =>
+            cells.OrderByDescending(c => c.GetInt("USAGE"))
+                .Select(c => c.Features.Where(f => f.ObjectClass == "DEPARE" && f.Geometry == S57FeatureGeometry.FG_Area && Contains(f.Points, lat, lon)).OrderBy(LeastDepth).FirstOrDefault())
+                .FirstOrDefault(f => f != null);
 
         /// <summary>Whether a ring of lat/lon points holds the position (even-odd rule).</summary>
         public static bool Contains(List<double[]> ring, double lat, double lon)
