@@ -151,7 +151,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub obs_Changed() Handles obs.Changed
+    Private Sub obs_Changed() Handles obs.OnChanged
         ' Rows are cleared first because Number is the primary key; adding a chart that is already
         ' in the table would throw a ConstraintException.
         dt.Rows.Clear()

@@ -512,6 +512,69 @@ namespace ENCX
     [InterfaceType(ComInterfaceType.InterfaceIsDual)]
     public interface IRasChartInfo
     {
+
+        [DispId(100)]
+        string Number { get; }
+
+        [DispId(101)]
+        string CountryOfOrigin { get; }
+
+        [DispId(102)]
+        string Description { get; }
+
+        [DispId(103)]
+        System.DateTime EditionDate { get; }
+
+        [DispId(104)]
+        RasCD InstallationCD { get; }
+
+        [DispId(105)]
+        string InternationalNumber { get; }
+
+        [DispId(106)]
+        bool IsComplete { get; }
+
+        [DispId(107)]
+        bool IsWithdrawn { get; }
+
+        [DispId(108)]
+        System.DateTime LastChanged { get; }
+
+        [DispId(109)]
+        System.DateTime LatestCorrectionDate { get; }
+
+        [DispId(110)]
+        RasNoticeToMarinersNumber LatestNoticeToMarinersNumber { get; }
+
+        [DispId(111)]
+        RasCD MissingReInstallationCD { get; }
+
+        [DispId(112)]
+        RasCD MissingUpdateCD { get; }
+
+        [DispId(113)]
+        string NativeFormatLongDescription { get; }
+
+        [DispId(114)]
+        string NativeFormatShortDescription { get; }
+
+        [DispId(115)]
+        RasNoticesToMariners NoticesToMariners { get; }
+
+        [DispId(116)]
+        RasPanelIdentifiers PanelIdentifiers { get; }
+
+        [DispId(117)]
+        string Producer1 { get; }
+
+        [DispId(118)]
+        string Producer2 { get; }
+
+        [DispId(119)]
+        System.DateTime RasterChartIssueDate { get; }
+
+        [DispId(120)]
+        bool RequiresLicence { get; }
     }
 
     [ComImport]
@@ -686,6 +749,41 @@ namespace ENCX
     [ComImport]
     [Guid("CB25F6C8-7CB6-11E1-8889-0024E84637BE")]
     public interface S57AttributeValue : IS57AttributeValue
+    {
+    }
+
+    /// <summary>
+    /// A chart CD of the raster service: the one a chart was installed from, or one it still needs.
+    /// </summary>
+    [ComImport]
+    [Guid("CB25F6C9-7CB6-11E1-8889-0024E84637BE")]
+    [TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    [InterfaceType(ComInterfaceType.InterfaceIsDual)]
+    public interface IRasCD
+    {
+
+        [DispId(100)]
+        string Description { get; }
+
+        [DispId(101)]
+        System.DateTime IssueDate { get; }
+    }
+
+    [ComImport]
+    [Guid("CB25F6C9-7CB6-11E1-8889-0024E84637BE")]
+    public interface RasCD : IRasCD
+    {
+    }
+
+    [ComImport]
+    [Guid("CB25F624-7CB6-11E1-8889-0024E84637BE")]
+    public interface RasCharts : IRasCharts
+    {
+    }
+
+    [ComImport]
+    [Guid("CB25F628-7CB6-11E1-8889-0024E84637BE")]
+    public interface RasNoticesToMariners : IRasNoticesToMariners
     {
     }
 }

@@ -134,6 +134,9 @@ namespace ENCX
         [DispId(0x11), TypeLibFunc(TypeLibFuncFlags.FRestricted | TypeLibFuncFlags.FHidden), MethodImpl(MethodImplOptions.InternalCall)]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         uint Address();
+
+        [DispId(100)]
+        RasCharts Charts { get; }
     }
 
     [ComImport, Guid("CB25F626-7CB6-11E1-8889-0024E84637BE"), TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
@@ -146,6 +149,12 @@ namespace ENCX
         [DispId(3), MethodImpl(MethodImplOptions.InternalCall)]
         [return: MarshalAs(UnmanagedType.BStr)]
         string ToString();
+
+        [DispId(100)]
+        int Year { get; }
+
+        [DispId(101)]
+        int Number { get; }
     }
 
     [ComImport, Guid("CB25F628-7CB6-11E1-8889-0024E84637BE"), TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
@@ -154,6 +163,9 @@ namespace ENCX
         [DispId(-4), TypeLibFunc(TypeLibFuncFlags.FRestricted), MethodImpl(MethodImplOptions.InternalCall)]
         [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalType="System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, CustomMarshalers, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a")]
         IEnumerator GetEnumerator();
+
+        [DispId(100)]
+        int Count { get; }
     }
 
     [ComImport, Guid("CB25F629-7CB6-11E1-8889-0024E84637BE"), TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
@@ -174,6 +186,9 @@ namespace ENCX
         [DispId(-4), TypeLibFunc(TypeLibFuncFlags.FRestricted), MethodImpl(MethodImplOptions.InternalCall)]
         [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalType="System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, CustomMarshalers, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a")]
         IEnumerator GetEnumerator();
+
+        [DispId(100)]
+        int Count { get; }
     }
 
     [ComImport, Guid("CB25F62D-7CB6-11E1-8889-0024E84637BE"), TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]

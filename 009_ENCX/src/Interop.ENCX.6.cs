@@ -317,6 +317,9 @@ namespace ENCX
         [DispId(17)]
         [TypeLibFunc(TypeLibFuncFlags.FHidden | TypeLibFuncFlags.FRestricted)]
         public virtual extern uint Address();
+
+        [DispId(100)]
+        public virtual extern RasCharts Charts { get; }
     }
 
     /// <summary>
@@ -335,6 +338,12 @@ namespace ENCX
         [return: MarshalAs(UnmanagedType.BStr)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern string ToString();
+
+        [DispId(100)]
+        public virtual extern int Year { get; }
+
+        [DispId(101)]
+        public virtual extern int Number { get; }
     }
 
     [ComImport]
@@ -362,6 +371,9 @@ namespace ENCX
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalType="System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, CustomMarshalers, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a")]
         public virtual extern IEnumerator GetEnumerator();
+
+        [DispId(100)]
+        public virtual extern int Count { get; }
     }
 
     [ComImport]

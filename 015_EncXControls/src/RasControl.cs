@@ -160,6 +160,17 @@ public class RasControl : System.Windows.Forms.UserControl {
   bool m_bLoadedChart;
   string m_sChartNumber;
 
+  // Takes the draw object to show, sizes it to the control and reloads the chart on every
+  // dongle change, since raster chart data depends on the dongle.
+  public void Init(ENCX.RasDraw rasDraw, ENCX.Dongle dongle) {
+    m_rasDraw = rasDraw;
+    m_dongle = dongle;
+    m_dongleObserver = new ENCX.DongleObserverClass();
+    m_dongleObserver.Register(dongle);
+    m_dongleObserver.OnDongleChangeEvt += OnDongleChanged;
+    DoOnSize();
+    Invalidate();
+  }
   public void SetChart(ENCX.RasManager rasMgr, string sChartNumber) {
     // Clearing the flag makes TryLoadChart reopen even the chart that is already shown.
     m_bLoadedChart = false;

@@ -142,7 +142,7 @@ namespace EncXCOM
 
     /// <summary>
     /// The handlers of one event, each raised on the synchronization context it was added on (the
-    /// form's thread for a form), or directly where it had none.
+    /// form's thread for a form), or directly where it had none or where that is the caller's.
     /// </summary>
     public sealed class Event
     {
@@ -167,7 +167,7 @@ namespace EncXCOM
             foreach (DictionaryEntry h in copy)
             {
                 var handler = (Delegate)h.Key;
-                if (h.Value is SynchronizationContext context) context.Post(_ => handler.DynamicInvoke(args), null);
+                if (h.Value is SynchronizationContext context && context != SynchronizationContext.Current) context.Post(_ => handler.DynamicInvoke(args), null);
                 else handler.DynamicInvoke(args);
             }
         }

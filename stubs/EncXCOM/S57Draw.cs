@@ -184,7 +184,7 @@ namespace EncXCOM
         /// On Mono the HDC of a Graphics is its libgdiplus pointer, and the control hands only its
         /// low 32 bits; the upper bits are those of a Graphics made here on the same heap.
         /// </summary>
-        static Graphics GraphicsFromHdc(int hdc)
+        internal static Graphics GraphicsFromHdc(int hdc)
         {
             using (var bitmap = new Bitmap(1, 1))
             using (var probe = Graphics.FromImage(bitmap))
