@@ -786,4 +786,18 @@ namespace ENCX
     public interface RasNoticesToMariners : IRasNoticesToMariners
     {
     }
+
+    [ComImport]
+    [Guid("CB25F6CA-7CB6-11E1-8889-0024E84637BE")]
+    [TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
+    [InterfaceType(ComInterfaceType.InterfaceIsDual)]
+    public interface IVPFIteratorGuide_CoverageUse
+    {
+
+        [DispId(100)]
+        string Description { get; }
+
+        [DispId(101)]
+        bool Use { get; set; }
+    }
 }

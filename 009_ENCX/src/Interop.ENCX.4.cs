@@ -425,6 +425,9 @@ namespace ENCX
 
         [DispId(109)]
         S57Projection ProjectionType { get; set; }
+
+        [DispId(110)]
+        VPFDisplaySettings VPFDisplaySettings { get; }
     }
     
     /// <summary>

@@ -304,6 +304,21 @@ namespace ENCX
 		[return: ComAliasName("ENCX.ULONG_PTR")]
 
 		uint Address();
+
+		[DispId(100)]
+		VPFFeatureSet FeatureSet { get; }
+
+		[DispId(101)]
+		bool ShallowPattern { get; set; }
+
+		[DispId(102)]
+		bool SimplifiedSymbols { get; set; }
+
+		[DispId(103)]
+		bool TwoColourShadingForDepthZones { get; set; }
+
+		[DispId(104)]
+		double CompilationScaleZoomFactor { get; set; }
 	}
 
 	[ComImport]
@@ -396,6 +411,9 @@ namespace ENCX
 		[return: ComAliasName("ENCX.ULONG_PTR")]
 
 		uint Address();
+
+		[DispId(142)]
+		VPFIteratorGuide IteratorGuide { get; }
 	}
 
 	[ComImport]

@@ -777,5 +777,8 @@ namespace ENCX {
 
         [System.Runtime.InteropServices.DispIdAttribute(109)]
         public virtual extern S57Projection ProjectionType { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(110)]
+        public virtual extern VPFDisplaySettings VPFDisplaySettings { get; }
     }
 }

@@ -227,6 +227,9 @@ namespace ENCX
 		[System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
 		[return: System.Runtime.InteropServices.ComAliasNameAttribute("ENCX.ULONG_PTR")]
 		public virtual extern uint Address();
+
+		[System.Runtime.InteropServices.DispIdAttribute(142)]
+		public virtual extern VPFIteratorGuide IteratorGuide { get; }
 	}
 
 	[System.Runtime.InteropServices.ComImportAttribute()]
@@ -388,6 +391,21 @@ namespace ENCX
 		[System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
 		[return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Struct)]
 		public virtual extern object Clone();
+
+		[System.Runtime.InteropServices.DispIdAttribute(100)]
+		public virtual extern VPFFeatureSet FeatureSet { get; }
+
+		[System.Runtime.InteropServices.DispIdAttribute(101)]
+		public virtual extern bool ShallowPattern { get; set; }
+
+		[System.Runtime.InteropServices.DispIdAttribute(102)]
+		public virtual extern bool SimplifiedSymbols { get; set; }
+
+		[System.Runtime.InteropServices.DispIdAttribute(103)]
+		public virtual extern bool TwoColourShadingForDepthZones { get; set; }
+
+		[System.Runtime.InteropServices.DispIdAttribute(104)]
+		public virtual extern double CompilationScaleZoomFactor { get; set; }
 	}
 
 	[System.Runtime.InteropServices.ComImportAttribute()]

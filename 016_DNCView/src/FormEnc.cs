@@ -309,6 +309,50 @@ namespace DNCView
     }
 
 
+    /// <summary>
+    /// Opens the SENC and the VPF data of the settings on the Humber, and wires the control, the
+    /// observers, the right click and the settings controls to this form.
+    /// </summary>
+    private void InitializeENCXControl()
+    {
+      m_lib = new LibraryClass();
+      m_senc = new S57ManagerClass();
+      m_venc = new VPFManagerClass();
+      m_draw = new S57DrawClass();
+      m_dongleNotify = new DongleObserverClass();
+      m_catNotify = new S57CatalogueObserverClass();
+      m_vpfCatNotify = new VPFCatalogueObserverClass();
+      try
+      {
+        m_lib.Construct( "", "" );
+        m_senc.OpenSenc( m_lib, System.Configuration.ConfigurationManager.AppSettings[ "SencPath" ] );
+        m_venc.OpenVenc( m_lib, System.Configuration.ConfigurationManager.AppSettings[ "VPFPath" ] );
+      }
+      catch ( Exception e )
+      {
+        MessageBox.Show( "Error when opening the charts: " + e.ToString() );
+      }
+      m_draw.SetManager( m_senc );
+      m_draw.SetVPFManager( m_venc );
+      GeoRect newPosition = new GeoRectClass();
+      newPosition.LatN = 53.9;
+      newPosition.LonW = -0.6;
+      newPosition.LatS = 53.4;
+      newPosition.LonE = 0.4;
+      m_draw.SetPositionAndScale( newPosition );
+      S57Control1.Init( m_draw, m_lib.Dongle );
+
+      m_dongleNotify.Register( m_lib.Dongle );
+      m_dongleNotify.OnDongleChangeEvt += m_notify_OnDongleChangeEvt;
+      m_catNotify.Register( m_senc );
+      m_catNotify.OnChanged += s57Catalogue_OnChanged;
+      m_vpfCatNotify.Register( m_venc );
+      m_vpfCatNotify.OnChanged += vpfCatalogue_OnChanged;
+      S57Control1.MouseClick += S57Control1_MouseClick;
+      UpdateDongleLabel();
+      InitControls();
+    }
+
     private void CloseENCX()
     {
       // None of these fields may be used after this. Observers are released first and the library
@@ -408,10 +452,10 @@ namespace DNCView
       IVPFFeatureSet featureSet = displaySettings.FeatureSet;
       // Setting Checked raises CheckedChanged when the state differs, so those handlers rewrite
       // the same settings and repaint.
-      cbNode.Checked = featureSet.Contains( VPFFeatureType.VPF_NODE_FEATURE );
-      cbText.Checked = featureSet.Contains( VPFFeatureType.VPF_TEXT_FEATURE );
-      cbEdge.Checked = featureSet.Contains( VPFFeatureType.VPF_EDGE_FEATURE );
-      cbFace.Checked = featureSet.Contains( VPFFeatureType.VPF_FACE_FEATURE );
+      cbNode.Checked = featureSet.Contains( VPFFeatureType.FT_Node );
+      cbText.Checked = featureSet.Contains( VPFFeatureType.FT_Text );
+      cbEdge.Checked = featureSet.Contains( VPFFeatureType.FT_Edge );
+      cbFace.Checked = featureSet.Contains( VPFFeatureType.FT_Face );
       cbShallowPattern.Checked = displaySettings.ShallowPattern;
       cbSimplifiedSymbols.Checked = displaySettings.SimplifiedSymbols;
       cbTwoColourShadingForDepths.Checked = displaySettings.TwoColourShadingForDepthZones;
@@ -427,7 +471,7 @@ namespace DNCView
 
     private void cbNode_CheckedChanged( object sender, EventArgs e )
     {
-      VPFFeatureType feature = VPFFeatureType.VPF_NODE_FEATURE;
+      VPFFeatureType feature = VPFFeatureType.FT_Node;
       IVPFDisplaySettings displaySettings = m_draw.VPFDisplaySettings;
       if ( cbNode.Checked == false )
         displaySettings.FeatureSet.Remove( feature );
@@ -439,7 +483,7 @@ namespace DNCView
 
     private void cbText_CheckedChanged( object sender, EventArgs e )
     {
-      VPFFeatureType feature = VPFFeatureType.VPF_TEXT_FEATURE;
+      VPFFeatureType feature = VPFFeatureType.FT_Text;
       IVPFDisplaySettings displaySettings = m_draw.VPFDisplaySettings;
       if ( cbText.Checked == false )
         displaySettings.FeatureSet.Remove( feature );
@@ -451,7 +495,7 @@ namespace DNCView
 
     private void cbEdge_CheckedChanged( object sender, EventArgs e )
     {
-      VPFFeatureType feature = VPFFeatureType.VPF_EDGE_FEATURE;
+      VPFFeatureType feature = VPFFeatureType.FT_Edge;
       IVPFDisplaySettings displaySettings = m_draw.VPFDisplaySettings;
       if ( cbEdge.Checked == false )
         displaySettings.FeatureSet.Remove( feature );
@@ -463,7 +507,7 @@ namespace DNCView
 
     private void cbFace_CheckedChanged( object sender, EventArgs e )
     {
-      VPFFeatureType feature = VPFFeatureType.VPF_FACE_FEATURE;
+      VPFFeatureType feature = VPFFeatureType.FT_Face;
       IVPFDisplaySettings displaySettings = m_draw.VPFDisplaySettings;
       if ( cbFace.Checked == false )
         displaySettings.FeatureSet.Remove( feature );

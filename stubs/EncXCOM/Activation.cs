@@ -35,9 +35,20 @@ namespace EncXCOM
             if (registered) return;
             registered = true;
             ChannelServices.RegisterChannel(new Channel(), false);
+            // What COM's runtime does for its objects: ReleaseComObject takes the stand-in's.
+            new HarmonyLib.Harmony("EncXCOM").Patch(typeof(System.Runtime.InteropServices.Marshal).GetMethod("ReleaseComObject"),
+                prefix: new HarmonyLib.HarmonyMethod(typeof(Activation).GetMethod(nameof(ReleaseStandIn), BindingFlags.NonPublic | BindingFlags.Static)));
             foreach (var asm in new[] { typeof(ENCX.LibraryClass).Assembly, typeof(ManageENC.ManagerClass).Assembly })
                 foreach (var t in asm.GetTypes().Where(t => t.IsClass && t.IsImport))
                     RemotingConfiguration.RegisterActivatedClientType(t, Scheme + "//activator");
+        }
+
+        /// <summary>Releasing a stand-in object leaves no reference count: 0, and Mono's own code is skipped.</summary>
+        static bool ReleaseStandIn(object o, ref int __result)
+        {
+            if (o == null || Unwrap(o) == o) return true;
+            __result = 0;
+            return false;
         }
 
         /// <summary>The stand-in object behind a proxy the program hands back, else the value itself.</summary>

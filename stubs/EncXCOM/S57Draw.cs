@@ -48,6 +48,12 @@ namespace EncXCOM
 
         public void SetManager(S57Manager manager) => Manager = manager;
 
+        public VPFManager VPFManager { get; private set; }
+        public VPFDisplaySettings VPFDisplaySettings { get; } = new VPFDisplaySettings();
+        public void SetVPFManager(VPFManager manager) => VPFManager = manager;
+        public string VPFFeaturesAtPoint(PixelPoint p) => VpfQueries.Features(VPFManager, VPFDisplaySettings, GeoPix, p);
+        public string VPFCoveragesAtPoint(PixelPoint p) => VpfQueries.Coverages(VPFManager, GeoPix, p);
+
         public PixelSize GetSize() => new PixelSize { Width = GeoPix.Width, Height = GeoPix.Height };
 
         /// <summary>A resize keeps the rectangle of SetPositionAndScale in view until the view moves.</summary>
