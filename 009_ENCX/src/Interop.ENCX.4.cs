@@ -243,6 +243,12 @@ namespace ENCX
 
         [DispId(117)]
         bool OverscaleIndicator { get; set; }
+
+        /// <summary>
+        /// Whether the display class is shown.
+        /// </summary>
+        [DispId(118)]
+        bool this[S52Classes displayClass] { get; set; }
     }
     
     /// <summary>

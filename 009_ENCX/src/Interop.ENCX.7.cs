@@ -571,6 +571,9 @@ namespace ENCX {
 
         [System.Runtime.InteropServices.DispIdAttribute(117)]
         public virtual extern bool OverscaleIndicator { get; set; }
+
+        [System.Runtime.InteropServices.DispIdAttribute(118)]
+        public virtual extern bool this[S52Classes displayClass] { get; set; }
     }
     
     /// <summary>

@@ -371,6 +371,9 @@ namespace ENCX
         [DispIdAttribute(-4)]
         [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalTypeRef=typeof(System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler))]
         public virtual extern System.Collections.IEnumerator GetEnumerator();
+
+        [DispId(100)]
+        public virtual extern int Count { get; }
     }
     
     [GuidAttribute("CB25F617-7CB6-11E1-8889-0024E84637BE")]

@@ -146,6 +146,15 @@ namespace EncXCOM
             HighlightedDepth = depthMetres;
         }
 
+        /// <summary>The bearing shown up; kept, but the stand-in draws north up.</summary>
+        public double DirectionOfUp { get; private set; }
+
+        public bool SetDirectionOfUp(double degrees, PixelPoint anchor)
+        {
+            DirectionOfUp = degrees;
+            return true;
+        }
+
         public void AdjustAreaSymbolOffsets(int cx, int cy)
         {
             AreaSymbolOffsetX += cx;

@@ -38,6 +38,12 @@ namespace EncXCOM
             for (int id = start; id <= end; id++) viewingGroups[id] = shown;
         }
 
+        readonly Dictionary<S52Classes, bool> displayClasses = new Dictionary<S52Classes, bool>();
+
+        /// <summary>Every display class is shown until it is switched off.</summary>
+        public bool get_Item(S52Classes displayClass) => !displayClasses.TryGetValue(displayClass, out bool shown) || shown;
+        public void set_Item(S52Classes displayClass, bool shown) => displayClasses[displayClass] = shown;
+
         public bool get_TextGroup(int id) => textGroups.TryGetValue(id, out bool shown) && shown;
         public void set_TextGroup(int id, bool shown) => textGroups[id] = shown;
 
