@@ -14,16 +14,15 @@ namespace EncXCOM
 
         public Dongle Dongle { get; } = new Dongle();
         public bool ValidDFSFile => dfsFileName.Length > 0 && File.Exists(dfsFileName);
-        public bool ObserverEnabled { get; private set; }
 
         public void Construct(string oemKey, string dfsFileName)
         {
             this.dfsFileName = dfsFileName ?? "";
         }
 
+        /// <summary>Starts watching the dongle; it never changes here, so no change is reported.</summary>
         public void EnableObserver()
         {
-            ObserverEnabled = true;
         }
 
         public void add_OnDongleChange(Delegate handler) => OnDongleChange.Add(handler);

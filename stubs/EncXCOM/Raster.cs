@@ -46,14 +46,14 @@ namespace EncXCOM
     public class RasManager
     {
         public List<RasterChart> ChartList { get; private set; } = new List<RasterChart>();
-        internal readonly List<RasCatalogueObserver> Observers = new List<RasCatalogueObserver>();
+        internal readonly List<CatalogueObserver> Observers = new List<CatalogueObserver>();
 
         public void OpenRasFolder(Library library, string path)
         {
             string folder = Paths.Resolve(path);
             if (!Directory.Exists(folder)) throw new DirectoryNotFoundException("RENC folder not found: " + path);
             ChartList = Directory.GetFiles(folder, "*.chart").Select(RasterChart.Read).OrderBy(c => c.Get("NUMBER"), StringComparer.Ordinal).ToList();
-            lock (Observers) foreach (var o in Observers) o.OnChanged.Raise();
+            CatalogueObserver.Notify(Observers);
         }
 
         /// <summary>The chart numbers, as strings.</summary>
@@ -123,26 +123,9 @@ namespace EncXCOM
         public bool RequiresLicence => chart.Get("LICENCE") == "yes";
     }
 
-    public class RasCatalogueObserver
+    public class RasCatalogueObserver : CatalogueObserver
     {
-        public readonly Event OnChanged = new Event();
-        RasManager manager;
-
-        public void Register(RasManager m)
-        {
-            Unregister();
-            manager = m;
-            lock (m.Observers) m.Observers.Add(this);
-        }
-
-        public void Unregister()
-        {
-            if (manager != null) lock (manager.Observers) manager.Observers.Remove(this);
-            manager = null;
-        }
-
-        public void add_OnChanged(Delegate handler) => OnChanged.Add(handler);
-        public void remove_OnChanged(Delegate handler) => OnChanged.Remove(handler);
+        public void Register(RasManager m) => RegisterWith(m.Observers);
     }
 
     public class RasChartPanelIdentifier

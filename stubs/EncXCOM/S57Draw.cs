@@ -112,7 +112,6 @@ namespace EncXCOM
             DisplayScale = scale;
             Update();
             SetPosition(geo, anchor);
-            fitted = null;
         }
 
         /// <summary>

@@ -18,7 +18,7 @@ namespace EncXCOM
         public List<Cell> CellList { get; private set; } = new List<Cell>();
         /// <summary>The library's own shoreline unless a WVS file is opened with the SENC.</summary>
         public List<ShorelineElement> Shoreline { get; private set; }
-        internal readonly List<S57CatalogueObserver> Observers = new List<S57CatalogueObserver>();
+        internal readonly List<CatalogueObserver> Observers = new List<CatalogueObserver>();
         FileSystemWatcher watcher;
 
         public void OpenSenc(Library library, string sencFolder) => OpenSencAndWVS(library, sencFolder, "");
@@ -96,11 +96,7 @@ namespace EncXCOM
             Notify();
         }
 
-        void Notify()
-        {
-            lock (Observers)
-                foreach (var o in Observers) o.OnChanged.Raise();
-        }
+        void Notify() => CatalogueObserver.Notify(Observers);
 
         public string UserPermit()
         {
@@ -110,25 +106,40 @@ namespace EncXCOM
         }
     }
 
-    public class S57CatalogueObserver
+    /// <summary>
+    /// An observer of a catalogue (S-57, raster or VPF): registered with its manager, it raises
+    /// OnChanged when the manager's catalogue changes.
+    /// </summary>
+    public abstract class CatalogueObserver
     {
         public readonly Event OnChanged = new Event();
-        S57Manager manager;
+        List<CatalogueObserver> registeredWith;
 
-        public void Register(S57Manager m)
+        protected void RegisterWith(List<CatalogueObserver> observers)
         {
             Unregister();
-            manager = m;
-            lock (m.Observers) m.Observers.Add(this);
+            registeredWith = observers;
+            lock (observers) observers.Add(this);
         }
 
         public void Unregister()
         {
-            if (manager != null) lock (manager.Observers) manager.Observers.Remove(this);
-            manager = null;
+            if (registeredWith != null) lock (registeredWith) registeredWith.Remove(this);
+            registeredWith = null;
         }
 
         public void add_OnChanged(Delegate handler) => OnChanged.Add(handler);
         public void remove_OnChanged(Delegate handler) => OnChanged.Remove(handler);
+
+        public static void Notify(List<CatalogueObserver> observers)
+        {
+            lock (observers)
+                foreach (var o in observers) o.OnChanged.Raise();
+        }
+    }
+
+    public class S57CatalogueObserver : CatalogueObserver
+    {
+        public void Register(S57Manager m) => RegisterWith(m.Observers);
     }
 }

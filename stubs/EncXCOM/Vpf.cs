@@ -68,7 +68,7 @@ namespace EncXCOM
 
     public class VPFManager
     {
-        internal readonly List<VPFCatalogueObserver> Observers = new List<VPFCatalogueObserver>();
+        internal readonly List<CatalogueObserver> Observers = new List<CatalogueObserver>();
 
         /// <summary>The databases, libraries and coverages of the open folder; their Use values stay.</summary>
         public VPFIteratorGuide IteratorGuide { get; private set; } = new VPFIteratorGuide();
@@ -91,7 +91,7 @@ namespace EncXCOM
                 guide.Items.Add(dbUse);
             }
             IteratorGuide = guide;
-            lock (Observers) foreach (var o in Observers) o.OnChanged.Raise();
+            CatalogueObserver.Notify(Observers);
         }
 
         public void CloseVenc() => IteratorGuide = new VPFIteratorGuide();
@@ -109,26 +109,9 @@ namespace EncXCOM
         }
     }
 
-    public class VPFCatalogueObserver
+    public class VPFCatalogueObserver : CatalogueObserver
     {
-        public readonly Event OnChanged = new Event();
-        VPFManager manager;
-
-        public void Register(VPFManager m)
-        {
-            Unregister();
-            manager = m;
-            lock (m.Observers) m.Observers.Add(this);
-        }
-
-        public void Unregister()
-        {
-            if (manager != null) lock (manager.Observers) manager.Observers.Remove(this);
-            manager = null;
-        }
-
-        public void add_OnChanged(Delegate handler) => OnChanged.Add(handler);
-        public void remove_OnChanged(Delegate handler) => OnChanged.Remove(handler);
+        public void Register(VPFManager m) => RegisterWith(m.Observers);
     }
 
     public class VPFFeatureSet
