@@ -108,15 +108,29 @@ namespace Tests
         }
 
         [Test]
-        public void WheelClicksStepAlongTheScalesAndStopAtTheEnds()
+        public void WheelClicksZoomTheControlAboutTheMouse()
         {
             S57Draw draw = new S57DrawClass();
-            draw.CalculateNewDisplayScale(out bool changed, out int scale, 50000, -2, 0);
-            Assert.That((changed, scale), Is.EqualTo((true, 10000)));
-            draw.CalculateNewDisplayScale(out changed, out scale, 60000, 1, 0);
-            Assert.That((changed, scale), Is.EqualTo((true, 100000)));
-            draw.CalculateNewDisplayScale(out changed, out scale, 500, -1, 0);
-            Assert.That((changed, scale), Is.EqualTo((false, 500)));
+            using (var control = new S57Control { Size = new Size(400, 300) })
+            {
+                control.Init(draw, new LibraryClass().Dongle);
+                draw.SetDisplayScale(50000, null);
+                Action<int> wheel = delta => Program.Call(control, "OnMouseWheel", control, new MouseEventArgs(MouseButtons.None, 0, 100, 80, delta));
+                PixelPoint mouse = new PixelPointClass();
+                mouse.X = 100; mouse.Y = 80;
+                GeoPoint under = draw.GeoPix.GeoPointFromPixelPoint(mouse);
+
+                wheel(60);
+                Assert.That(draw.DisplayScale, Is.EqualTo(50000), "half a click");
+                wheel(60);
+                Assert.That(draw.DisplayScale, Is.EqualTo(20000), "wheel up zooms in one step");
+                PixelPoint now = draw.GeoPix.Point(under);
+                Assert.That((Math.Round(now.X, 3), Math.Round(now.Y, 3)), Is.EqualTo((100.0, 80.0)));
+                wheel(-360);
+                Assert.That(draw.DisplayScale, Is.EqualTo(100000), "three clicks out, at most two steps");
+                for (int i = 0; i < 5; i++) wheel(600);
+                Assert.That(draw.DisplayScale, Is.EqualTo(500), "the scales end");
+            }
         }
 
         [Test]
