@@ -49,8 +49,7 @@ namespace EncXCOM
 
         string Link(Feature f)
         {
-            var c = new S57ObjectClass();
-            c.Construct(f.ObjectClass);
+            var c = S57ObjectClass.Of(f.ObjectClass);
             string name = f.Attribute("OBJNAM");
             return "<a href=\"clickevent:f" + (features.IndexOf(f) + 1) + "\">" + E(c.Description + (name == null ? "" : " " + name)) + "</a> (" + E(S57FeatureIdentifier.Of(f).ToString()) + ")";
         }
@@ -70,8 +69,7 @@ namespace EncXCOM
             {
                 var f = Feature(url);
                 if (f == null) return "";
-                var c = new S57ObjectClass();
-                c.Construct(f.ObjectClass);
+                var c = S57ObjectClass.Of(f.ObjectClass);
                 page.Append("<h1>" + E(c.Description) + " (" + E(f.ObjectClass) + ")</h1><p>" + E(S57FeatureIdentifier.Of(f).ToString()) + "</p><table>");
                 foreach (var a in f.Attributes)
                     page.Append("<tr><td>" + E(new S57Attribute { Acronym = a.Key }.Name) + "</td><td>" + E(a.Value) + "</td></tr>");

@@ -82,7 +82,7 @@ namespace EncXCOM
             var features = cells.OrderByDescending(c => c.GetInt("USAGE")).SelectMany(c => c.Features).ToList();
             for (int leg = 1; leg < route.Count; leg++)
             {
-                var line = new GeoLine { LineType = lineType == GeoLineType.GL_Rhumb ? GeoLineType.GL_Rhumb : GeoLineType.GL_GreatCircle, Point1 = route[leg - 1], Point2 = route[leg] };
+                var line = new GeoLine { LineType = lineType, Point1 = route[leg - 1], Point2 = route[leg] };
                 var samples = line.Densify(50).ToList();
                 // What holds each sample: the area type and the feature, or null feature for no data.
                 var areas = new List<XElement>();

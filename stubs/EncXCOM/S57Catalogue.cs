@@ -21,6 +21,13 @@ namespace EncXCOM
         public string Acronym { get; private set; } = "";
         public string Description => Names.TryGetValue(Acronym, out string name) ? name : Acronym;
 
+        public static S57ObjectClass Of(string acronym)
+        {
+            var c = new S57ObjectClass();
+            c.Construct(acronym);
+            return c;
+        }
+
         public void Construct(string acronym)
         {
             if (!Names.ContainsKey(acronym)) throw new COMException("Unknown object class " + acronym);

@@ -150,15 +150,7 @@ namespace EncXCOM
 
         public S57FeatureIdentifier FeatureID => S57FeatureIdentifier.Of(feature);
 
-        public S57ObjectClass ObjectClass
-        {
-            get
-            {
-                var c = new S57ObjectClass();
-                c.Construct(feature.ObjectClass);
-                return c;
-            }
-        }
+        public S57ObjectClass ObjectClass => S57ObjectClass.Of(feature.ObjectClass);
 
         public S57FeatureIdentifiers Slaves
         {
