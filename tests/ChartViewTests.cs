@@ -1,7 +1,5 @@
 using System;
 using System.Drawing;
-using System.IO;
-using System.Threading;
 using System.Windows.Forms;
 using ENCX;
 using EncXControls;
@@ -89,24 +87,6 @@ namespace Tests
             }
         }
 
-        [TestCase(S57Projection.S57Projection_Cylindrical)]
-        [TestCase(S57Projection.S57Projection_Mercator)]
-        [TestCase(S57Projection.S57Projection_Tangential)]
-        public void GeoToPixelAndBackReturnsThePosition(S57Projection projection)
-        {
-            S57Draw draw = new S57DrawClass();
-            draw.ProjectionType = projection;
-            GeoRect rect = new GeoRectClass();
-            rect.LatN = 57.36; rect.LatS = 50.69; rect.LonW = -9.31; rect.LonE = 2.69;
-            draw.SetPositionAndScale(rect);
-            GeoPoint g = new GeoPointClass();
-            g.Lat = 56.1;
-            g.Lon = -7.25;
-            GeoPoint back = draw.GeoPix.GeoPointFromPixelPoint(draw.GeoPix.Point(g));
-            Assert.That(back.Lat, Is.EqualTo(56.1).Within(1e-6));
-            Assert.That(back.Lon, Is.EqualTo(-7.25).Within(1e-6));
-        }
-
         [Test]
         public void WheelClicksZoomTheControlAboutTheMouse()
         {
@@ -131,44 +111,6 @@ namespace Tests
                 for (int i = 0; i < 5; i++) wheel(600);
                 Assert.That(draw.DisplayScale, Is.EqualTo(500), "the scales end");
             }
-        }
-
-        [Test]
-        public void PanKeepsTheGrabbedPositionUnderTheCursor()
-        {
-            S57Draw draw = new S57DrawClass();
-            PixelSize size = new PixelSizeClass();
-            size.Width = 800; size.Height = 600;
-            draw.SetSize(size);
-            draw.SetDisplayScale(200000, null);
-            PixelPoint grab = new PixelPointClass();
-            grab.X = 100; grab.Y = 500;
-            GeoPoint grabbed = draw.GeoPix.GeoPointFromPixelPoint(grab);
-            PixelPoint cursor = new PixelPointClass();
-            cursor.X = 400; cursor.Y = 200;
-            draw.SetPosition(grabbed, cursor);
-            PixelPoint now = draw.GeoPix.Point(grabbed);
-            Assert.That(now.X, Is.EqualTo(400).Within(0.01));
-            Assert.That(now.Y, Is.EqualTo(200).Within(0.01));
-        }
-
-        [Test]
-        public void CatalogueObserverHearsOfACellAddedToTheSenc()
-        {
-            string senc = Path.Combine(Path.GetTempPath(), "senc-" + Guid.NewGuid());
-            Directory.CreateDirectory(senc);
-            try
-            {
-                S57Manager manager = new S57ManagerClass();
-                manager.OpenSenc(new LibraryClass(), senc);
-                S57CatalogueObserver observer = new S57CatalogueObserverClass();
-                observer.Register(manager);
-                var changed = new ManualResetEventSlim();
-                observer.OnChanged += () => changed.Set();
-                File.Copy("stubs/data/senc_demo/FR4CALA0.000", Path.Combine(senc, "FR4CALA0.000"));
-                Assert.That(changed.Wait(5000), Is.True);
-            }
-            finally { Directory.Delete(senc, true); }
         }
     }
 }

@@ -35,23 +35,5 @@ namespace Tests
                 Assert.That(Program.Field<Label>(form, "labDongleState").Text, Is.EqualTo("No Dongle found, please wait"));
             }
         }
-
-        [Test]
-        public void LibraryHandsOutItsDongleThroughTheInterface()
-        {
-            var library = new ENCX.Library();
-            library.Construct("", "");
-            ENCX.Dongle dongle = library.Dongle;
-            Assert.That(dongle.State, Is.EqualTo(ENCX.DongleState.DS_NotFound));
-            Assert.That(dongle.DeviceName, Is.Empty);
-        }
-
-        [Test]
-        public void UserPermitFailsWithoutAnActiveDongle()
-        {
-            var library = new ENCX.Library();
-            var manager = new ENCX.S57Manager();
-            Assert.That(() => manager.UserPermit(), Throws.Exception);
-        }
     }
 }

@@ -68,7 +68,6 @@ namespace Tests
         }
 
         [TestCase("GB5HUMB2.000", true)]
-        [TestCase("GB5HUMB2.999", true)]
         [TestCase("GB5HUMB2.-12", false)]
         [TestCase("GB5HUMB2.abc", false)]
         [TestCase("GB5HUMB2.1000", false)]

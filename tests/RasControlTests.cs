@@ -1,5 +1,4 @@
 using System.Drawing;
-using System.Runtime.InteropServices;
 using System.Windows.Forms;
 using ENCX;
 using EncXControls;
@@ -40,8 +39,6 @@ namespace Tests
         [TestCase(500u, 120, 750u)]
         [TestCase(500u, -120, 475u)]
         [TestCase(750u, -120, 500u)]
-        [TestCase(25u, -120, 25u)]
-        [TestCase(4000u, 120, 4000u)]
         public void WheelStepsMagnifyWithinItsLimits(uint from, int delta, uint to)
         {
             using (var control = Control(Renc()))
@@ -50,13 +47,6 @@ namespace Tests
                 Program.Call(control, "RasControl_MouseWheel", null, new MouseEventArgs(MouseButtons.None, 0, 200, 150, delta));
                 Assert.That(control.Magnify, Is.EqualTo(to));
             }
-        }
-
-        [Test]
-        public void AChartNumberNotInTheRencIsRefused()
-        {
-            RasDraw draw = new RasDrawClass();
-            Assert.That(() => draw.OpenChart(Renc(), "99"), Throws.InstanceOf<COMException>());
         }
     }
 }

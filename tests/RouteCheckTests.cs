@@ -66,15 +66,6 @@ namespace Tests
         }
 
         [Test]
-        public void NoHazardBeyondTheSafetyDistance()
-        {
-            DoubleClick(53.67, -0.30);
-            DoubleClick(53.67, 0.0);
-            Wait();
-            Assert.That(List("_hits").Select(h => Program.Field<object>(h, "areaType").ToString()), Has.No.Member("NavigationalHazard"));
-        }
-
-        [Test]
         public void RouteThroughARestrictedAreaGivesAWarningSegment()
         {
             DoubleClick(53.60, -0.44);

@@ -76,8 +76,6 @@ namespace EncXCOM
         public GeoLineType LineType { get; set; } = GeoLineType.GL_GreatCircle;
         public GeoPoint Point1 { get; set; } = new GeoPoint();
         public GeoPoint Point2 { get; set; } = new GeoPoint();
-        public void SetPoint1(double lat, double lon) => Point1 = new GeoPoint(lat, lon);
-        public void SetPoint2(double lat, double lon) => Point2 = new GeoPoint(lat, lon);
 
         /// <summary>Points along the line, at most about the given metres apart.</summary>
         public IEnumerable<GeoPoint> Densify(double step = 1000)

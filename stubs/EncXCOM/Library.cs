@@ -44,10 +44,12 @@ namespace EncXCOM
     public class DongleObserver
     {
         public readonly Event OnDongleChangeEvt = new Event();
-        public Dongle Dongle { get; private set; }
 
-        public void Register(Dongle dongle) => Dongle = dongle;
-        public void Unregister() => Dongle = null;
+        /// <summary>Watches the dongle; its state never changes here, so no change is reported.</summary>
+        public void Register(Dongle dongle)
+        {
+        }
+
         public void add_OnDongleChangeEvt(Delegate handler) => OnDongleChangeEvt.Add(handler);
         public void remove_OnDongleChangeEvt(Delegate handler) => OnDongleChangeEvt.Remove(handler);
     }

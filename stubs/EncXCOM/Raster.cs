@@ -146,8 +146,6 @@ namespace EncXCOM
         uint magnify = 100;
         PixelRect rect = new PixelRect();
 
-        public string ChartNumber => chart?.Get("NUMBER") ?? "";
-
         /// <summary>Opens the chart of that number; "" leaves the view blank.</summary>
         public void OpenChart(RasManager manager, string number)
         {

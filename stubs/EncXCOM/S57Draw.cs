@@ -24,8 +24,6 @@ namespace EncXCOM
         public DisplayPalette DisplayPalette { get; } = new DisplayPalette();
         public uint BackgroundColour { get; set; } = 0x00B4D7F0;
         public int DisplayScale { get; private set; } = 1000000;
-        public int AreaSymbolOffsetX { get; private set; }
-        public int AreaSymbolOffsetY { get; private set; }
         double pixelSizeMetres = 0.00028;
 
         public S57Draw() => Update();
@@ -40,7 +38,6 @@ namespace EncXCOM
 
         public S57Projection ProjectionType
         {
-            get => GeoPix.Projection;
             set => GeoPix.Projection = value;
         }
 
@@ -129,36 +126,12 @@ namespace EncXCOM
             allowed = newScale != oldScale && Math.Abs(newScale - oldScale) >= smallestChange;
         }
 
-        /// <summary>The highlighted feature (and sounding depth); none after a clear with no feature.</summary>
-        public S57FeatureIdentifier Highlighted { get; private set; }
-        public double? HighlightedDepth { get; private set; }
-
-        public void HighlightFeature(S57FeatureIdentifier id, bool clear)
-        {
-            Highlighted = id;
-            HighlightedDepth = null;
-        }
-
-        public void HighlightSounding(S57FeatureIdentifier id, double depthMetres, bool clear)
-        {
-            Highlighted = id;
-            HighlightedDepth = depthMetres;
-        }
-
-        /// <summary>The bearing shown up; kept, but the stand-in draws north up.</summary>
-        public double DirectionOfUp { get; private set; }
-
-        public bool SetDirectionOfUp(double degrees, PixelPoint anchor)
-        {
-            DirectionOfUp = degrees;
-            return true;
-        }
-
-        public void AdjustAreaSymbolOffsets(int cx, int cy)
-        {
-            AreaSymbolOffsetX += cx;
-            AreaSymbolOffsetY += cy;
-        }
+        // Highlights and area symbols belong to the cells' features, which are not drawn without an
+        // active dongle; the stand-in draws north up.
+        public void HighlightFeature(S57FeatureIdentifier id, bool clear) { }
+        public void HighlightSounding(S57FeatureIdentifier id, double depthMetres, bool clear) { }
+        public bool SetDirectionOfUp(double degrees, PixelPoint anchor) => true;
+        public void AdjustAreaSymbolOffsets(int cx, int cy) { }
 
         /// <summary>The least depth of the depth area under the pixel, from the most detailed cell.</summary>
         public bool DepthAtPoint(PixelPoint pixel, out double depthInMetres)

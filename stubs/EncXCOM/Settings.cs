@@ -1,17 +1,12 @@
 // Stand-in for the chart library's display settings objects: the S-57 display settings, the world
 // shoreline (WVS) settings, the grid and its pens, and the palette. Each keeps the values it is
 // given; S57Draw reads them when it draws.
-using System.Collections.Generic;
 using ENCX;
 
 namespace EncXCOM
 {
     public class S57DisplaySettings
     {
-        readonly Dictionary<int, bool> viewingGroups = new Dictionary<int, bool>();
-        readonly Dictionary<int, bool> textGroups = new Dictionary<int, bool>();
-        readonly Dictionary<string, int> scamin = new Dictionary<string, int>();
-
         public int NumDepthZones { get; set; } = 4;
         public double VeryShallowContourMetres { get; set; } = 2;
         public double ShallowContourMetres { get; set; } = 5;
@@ -29,26 +24,13 @@ namespace EncXCOM
         public bool TwoColourShadingForDepthZones { get; set; }
         public bool OverscaleIndicator { get; set; } = true;
 
-        /// <summary>Every viewing group is shown until it is switched off.</summary>
-        public bool get_ViewingGroup(int id) => !viewingGroups.TryGetValue(id, out bool shown) || shown;
-        public void set_ViewingGroup(int id, bool shown) => viewingGroups[id] = shown;
-
-        public void SetViewingGroupRange(int start, int end, bool shown)
-        {
-            for (int id = start; id <= end; id++) viewingGroups[id] = shown;
-        }
-
-        readonly Dictionary<S52Classes, bool> displayClasses = new Dictionary<S52Classes, bool>();
-
-        /// <summary>Every display class is shown until it is switched off.</summary>
-        public bool get_Item(S52Classes displayClass) => !displayClasses.TryGetValue(displayClass, out bool shown) || shown;
-        public void set_Item(S52Classes displayClass, bool shown) => displayClasses[displayClass] = shown;
-
-        public bool get_TextGroup(int id) => textGroups.TryGetValue(id, out bool shown) && shown;
-        public void set_TextGroup(int id, bool shown) => textGroups[id] = shown;
-
-        public void SetScaminForObjectClass(S57ObjectClass objectClass, int value) => scamin[objectClass.Acronym] = value;
-        public int ScaminForObjectClass(S57ObjectClass objectClass) => scamin.TryGetValue(objectClass.Acronym, out int value) ? value : 0;
+        // Viewing groups, display classes, text groups and SCAMIN select which of the cells' features
+        // are drawn; no feature is drawn without an active dongle, so these are taken and not kept.
+        public void set_ViewingGroup(int id, bool shown) { }
+        public void SetViewingGroupRange(int start, int end, bool shown) { }
+        public void set_Item(S52Classes displayClass, bool shown) { }
+        public void set_TextGroup(int id, bool shown) { }
+        public void SetScaminForObjectClass(S57ObjectClass objectClass, int value) { }
     }
 
     public class WVSDisplaySettings

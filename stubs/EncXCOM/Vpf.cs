@@ -94,8 +94,6 @@ namespace EncXCOM
             CatalogueObserver.Notify(Observers);
         }
 
-        public void CloseVenc() => IteratorGuide = new VPFIteratorGuide();
-
         /// <summary>
         /// Starts the chart management program found in the folder. That program is the maker's own
         /// and is not part of this stand-in, so where the folder holds none this fails.

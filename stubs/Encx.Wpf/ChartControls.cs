@@ -6,7 +6,6 @@ using System;
 using System.Drawing;
 using System.Windows;
 using System.Windows.Controls;
-using System.Windows.Interop;
 using System.Windows.Media;
 using System.Windows.Media.Imaging;
 using ENCX;
@@ -34,8 +33,11 @@ namespace Encx.Wpf
                     Draw(hdc.ToInt32(), width, height);
                     g.ReleaseHdc(hdc);
                 }
-                IntPtr hBitmap = bitmap.GetHbitmap();
-                dc.DrawImage(Imaging.CreateBitmapSourceFromHBitmap(hBitmap, IntPtr.Zero, Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions()), new Rect(0, 0, width, height));
+                // Copied from the bitmap's pixels, so no GDI handle is made for each render.
+                var data = bitmap.LockBits(new Rectangle(0, 0, width, height), System.Drawing.Imaging.ImageLockMode.ReadOnly, System.Drawing.Imaging.PixelFormat.Format32bppArgb);
+                var image = BitmapSource.Create(width, height, 96, 96, PixelFormats.Bgra32, null, data.Scan0, data.Stride * height, data.Stride);
+                bitmap.UnlockBits(data);
+                dc.DrawImage(image, new Rect(0, 0, width, height));
             }
             OnBitmapUpdated?.Invoke();
         }

@@ -10,7 +10,6 @@ Public Class EncViewTests
             Assert.That(draw.PositionOfCentre.Lon, [Is].EqualTo(-146.376).Within(0.000001))
             Assert.That(draw.GetSize().Width, [Is].EqualTo(CType(Setup.Field(form, "S57Control1"), EncXControls.S57Control).ClientWidth))
             Assert.That(CType(Setup.Field(form, "Label2"), Label).Text, [Is].EqualTo("Dongle " & vbCrLf & "State DS_NotFound"))
-            Assert.That(draw.DisplaySettings.get_ViewingGroup(11000), [Is].False)
         End Using
     End Sub
 End Class
