@@ -66,6 +66,24 @@ namespace Tests
         }
 
         [Test]
+        public void TheFirstCheckUsesTheShownSafetyDistanceAndClearForgetsItsResult()
+        {
+            Assert.That(Program.Field<NumericUpDown>(form, "safetyDistanceCtrl").Value, Is.EqualTo(10));
+            // The wreck at 53.675 N 0.21 W lies 4.6 m from this great-circle leg.
+            var route = Program.Field<GeoPoints>(form, "m_lastPointsClicked");
+            route.AddLatLon(53.675, -0.30);
+            route.AddLatLon(53.675, -0.10);
+            Program.Call(form, "CheckRoute");
+            Wait();
+            Assert.That(List("_hits").Select(h => Program.Field<object>(h, "areaType").ToString()), Has.Member("NavigationalHazard"));
+
+            Program.Call(form, "btnClear_Click", null, EventArgs.Empty);
+            Program.Field<CheckedListBox>(form, "checkedLBAreas").SetItemChecked(1, false);
+            Application.DoEvents();
+            Assert.That(List("_hits"), Is.Empty);
+        }
+
+        [Test]
         public void RouteThroughARestrictedAreaGivesAWarningSegment()
         {
             DoubleClick(53.60, -0.44);

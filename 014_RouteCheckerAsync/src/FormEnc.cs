@@ -353,6 +353,7 @@ namespace RouteCheckerAsync
 			}
 			m_draw.SetManager(m_senc);
 			m_draw.DisplaySettings.SafetyContourMetres = (double)safetyContourCtrl.Value;
+			m_safetyDistance = (double)safetyDistanceCtrl.Value;
 			GeoRect newPosition = new GeoRectClass();
 			newPosition.LatN = 53.8;
 			newPosition.LonW = -0.45;
@@ -798,6 +799,7 @@ namespace RouteCheckerAsync
 			// The route is cleared before the overlays are, and all of them are emptied so the
 			// next paint draws a bare chart.
 			m_lastPointsClicked.Clear();
+			m_xmlRouteCheckResult = null;
 
 			//clear any previous highlights
 			_hits.Clear();

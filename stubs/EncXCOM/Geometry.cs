@@ -272,4 +272,21 @@ namespace EncXCOM
             }
         }
     }
+
+    /// <summary>A point and a segment from a to b in a plane (pixels, or metres about a position).</summary>
+    static class Segment
+    {
+        /// <summary>How far along the segment (0 to 1) its nearest point to x, y lies.</summary>
+        public static double Nearest(double x, double y, double[] a, double[] b)
+        {
+            double dx = b[0] - a[0], dy = b[1] - a[1], len = dx * dx + dy * dy;
+            return len == 0 ? 0 : Math.Max(0, Math.Min(1, ((x - a[0]) * dx + (y - a[1]) * dy) / len));
+        }
+
+        public static double Distance(double x, double y, double[] a, double[] b)
+        {
+            double t = Nearest(x, y, a, b), ex = a[0] + t * (b[0] - a[0]) - x, ey = a[1] + t * (b[1] - a[1]) - y;
+            return Math.Sqrt(ex * ex + ey * ey);
+        }
+    }
 }

@@ -32,17 +32,9 @@ namespace EncXCOM
             var near = all.Where(f => (f.Geometry == S57FeatureGeometry.FG_Point || f.Geometry == S57FeatureGeometry.FG_Sounding)
                 && f.Points.Select(px).Any(p => Math.Sqrt((p[0] - x) * (p[0] - x) + (p[1] - y) * (p[1] - y)) <= PointRadius));
             var lines = all.Where(f => f.Geometry == S57FeatureGeometry.FG_Line
-                && f.Points.Select(px).Zip(f.Points.Skip(1).Select(px), (a, b) => SegmentDistance(x, y, a, b)).Any(d => d <= LineDistance));
+                && f.Points.Select(px).Zip(f.Points.Skip(1).Select(px), (a, b) => Segment.Distance(x, y, a, b)).Any(d => d <= LineDistance));
             var areas = all.Where(f => f.Geometry == S57FeatureGeometry.FG_Area && S57Draw.Contains(f.Points, geo.Lat, geo.Lon));
             return near.Concat(lines).Concat(areas).ToList();
-        }
-
-        static double SegmentDistance(double x, double y, double[] a, double[] b)
-        {
-            double dx = b[0] - a[0], dy = b[1] - a[1], len = dx * dx + dy * dy;
-            double t = len == 0 ? 0 : Math.Max(0, Math.Min(1, ((x - a[0]) * dx + (y - a[1]) * dy) / len));
-            double ex = a[0] + t * dx - x, ey = a[1] + t * dy - y;
-            return Math.Sqrt(ex * ex + ey * ey);
         }
 
         static string E(string text) => WebUtility.HtmlEncode(text);

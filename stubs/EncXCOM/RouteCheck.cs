@@ -117,7 +117,11 @@ namespace EncXCOM
                         double depth = f.ObjectClass == "SOUNDG" ? p[2] : double.Parse(f.Attribute("VALSOU") ?? "0", CultureInfo.InvariantCulture);
                         if (depth >= safetyContour) continue;
                         var hazard = new GeoPoint(p[0], p[1]);
-                        var closest = samples.OrderBy(s => GeoLine.Distance(s, hazard)).First();
+                        // The nearest point of the leg: on each piece between neighbouring samples, in metres about the hazard.
+                        double metres = Math.PI / 180 * GeoLine.EarthRadius, cos = Math.Cos(p[0] * Math.PI / 180);
+                        Func<GeoPoint, double[]> local = s => new[] { (s.Lon - p[1]) * cos * metres, (s.Lat - p[0]) * metres };
+                        var closest = samples.Zip(samples.Skip(1), (a, b) => { double t = Segment.Nearest(0, 0, local(a), local(b)); return new GeoPoint(a.Lat + t * (b.Lat - a.Lat), a.Lon + t * (b.Lon - a.Lon)); })
+                            .OrderBy(s => GeoLine.Distance(s, hazard)).First();
                         if (GeoLine.Distance(closest, hazard) > safetyDistance) continue;
                         hazardRuns.Add(new XElement("Run",
                             new XElement("Start", Text(closest.Lat, closest.Lon)), new XElement("End", Text(closest.Lat, closest.Lon)),
