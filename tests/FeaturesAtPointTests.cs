@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.IO;
 using System.Windows.Forms;
 using ENCX;
 using NUnit.Framework;
@@ -44,6 +45,23 @@ namespace Tests
                 Assert.That(Program.Field<int>(pages, "_browserHistoryCurrent"), Is.EqualTo(0));
                 Assert.That(Program.Call(pages, "get_CanGoForward"), Is.True);
             }
+        }
+
+        [Test]
+        public void ClickOnAFeatureOfAClassOutsideTheDemoDataShowsItsPage()
+        {
+            string senc = Program.BuoySenc();
+            try
+            {
+                using (var form = (Form)Activator.CreateInstance(Program.Type("EncFeaturesAtPoint.FormEnc, EncFeaturesAtPoint"), true))
+                {
+                    form.Show();
+                    Program.Call(form, "OpenSenc", senc);
+                    Click(form, 53.62, -0.05);
+                    StringAssert.Contains("<li><a href=\"clickevent:f1\">BOYCAR</a> (GB6TEST1-ENC-540 1 1)</li>", Page(Program.Field<object>(form, "_featuresAtPoint"), "home"));
+                }
+            }
+            finally { Directory.Delete(senc, true); }
         }
 
         [Test]

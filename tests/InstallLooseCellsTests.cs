@@ -16,16 +16,21 @@ namespace Tests
         [TearDown]
         public void RemoveTemp() => Directory.Delete(temp, true);
 
-        /// <summary>Runs the program as the launcher does, with SencPath at a SENC of its own.</summary>
+        string Senc => Path.Combine(temp, "senc");
+        readonly StringWriter output = new StringWriter();
+
+        /// <summary>Runs the program as the launcher does, with SencPath at a SENC of its own; its output goes to output.</summary>
         string Install(string folder)
         {
-            string senc = Path.Combine(temp, "senc"), config = Path.Combine(temp, "installer.config");
+            string senc = Senc, config = Path.Combine(temp, "installer.config");
             File.WriteAllText(config, "<configuration><appSettings><add key=\"SencPath\" value=\"" + senc + "\" /></appSettings></configuration>");
             string bin = Path.GetDirectoryName(typeof(InstallLooseCellsTests).Assembly.Location);
             var domain = AppDomain.CreateDomain("installer", null, new AppDomainSetup { ApplicationBase = bin, ConfigurationFile = config });
             try
             {
                 domain.DoCallBack(EncXCOM.Activation.Register);
+                domain.SetData("output", output);
+                domain.DoCallBack(() => Console.SetOut((TextWriter)AppDomain.CurrentDomain.GetData("output")));
                 domain.ExecuteAssembly(Path.Combine(bin, "InstallLooseCells.exe"), new[] { folder });
             }
             finally { AppDomain.Unload(domain); }
@@ -57,6 +62,20 @@ namespace Tests
             world.LatN = 90; world.LatS = -90; world.LonE = 180; world.LonW = -180;
             ENCX.S57CellIdentifiers cells = manager.Cells(manager.InstalledProducts, world);
             Assert.That(cells.Cast<ENCX.S57CellIdentifier>().Select(c => c.CellName), Is.EqualTo(new[] { "GB5HUMB2" }));
+        }
+
+        [Test]
+        public void ACorruptInstalledBaseCellIsReportedAndTheRestInstalled()
+        {
+            string loose = Path.Combine(temp, "loose");
+            Copy(Path.GetFullPath("stubs/data/loose_cells"), loose);
+            string update = File.ReadAllText("stubs/data/loose_cells/ENC_ROOT/GB5HUMB2/GB5HUMB2.001").Replace("GB5HUMB2", "GB6TEST1");
+            File.WriteAllText(Path.Combine(loose, "GB6TEST1.001"), update); // before GB5HUMB2.001, which is in a subfolder
+            Directory.CreateDirectory(Senc);
+            File.WriteAllText(Path.Combine(Senc, "GB6TEST1.000"), "not a cell");
+            Install(loose);
+            StringAssert.Contains("GB6TEST1.001 could not be installed: GB6TEST1.000 line 1 is not a cell line", output.ToString());
+            Assert.That(EncXCOM.Cell.Read(Path.Combine(Senc, "GB5HUMB2.000")).Update, Is.EqualTo(1));
         }
 
         [Test]

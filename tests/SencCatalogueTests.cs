@@ -42,7 +42,33 @@ namespace Tests
                 Assert.That(Program.Field<TextBox>(form, "textBoxObjectClass").Text, Is.EqualTo(
                     "GB5HUMB1-ENC-540 1005 1\r\nGeometry: Point\r\nObject Class: WRECKS  Wreck\r\nProducts: ENC, IENC\r\n"));
                 Assert.That(Texts(form, "listAttributes"), Is.EqualTo(new[] { "CATWRK|CATWRK", "VALSOU|Value of sounding", "OBJNAM|Object name" }));
+
+                Select(form, "listFeatures", "    GB5HUMB1-ENC-540 1008 1", "OnFeatureChanged");
+                StringAssert.Contains("Object Class: LIGHTS  Light\r\n", Program.Field<TextBox>(form, "textBoxObjectClass").Text, "a slave");
+                Assert.That(Texts(form, "listAttributes"), Has.Member("LITCHR|LITCHR"));
             }
+        }
+
+        [Test]
+        public void ACellAddedToTheOpenSencIsListedOnceWithItsFeatures()
+        {
+            string senc = Program.BuoySenc();
+            try
+            {
+                using (var form = Open())
+                {
+                    Program.Call(form, "BuildCellsList", senc);
+                    Application.DoEvents();
+                    File.Copy("stubs/data/senc_demo/FR4CALA0.000", Path.Combine(senc, "FR4CALA0.000"));
+                    var clock = System.Diagnostics.Stopwatch.StartNew();
+                    while (clock.ElapsedMilliseconds < (Texts(form, "listCells").Length < 2 ? 5000 : 1000)) Application.DoEvents();
+                    Assert.That(Texts(form, "listCells"), Is.EqualTo(new[] { "FR4CALA0|ENC", "GB6TEST1|ENC" }));
+
+                    Select(form, "listCells", "GB6TEST1", "OnCellChanged");
+                    Assert.That(Texts(form, "listFeatures"), Is.EqualTo(new[] { "GB6TEST1-ENC-540 1 1|BOYCAR" }), "a class outside the demo data");
+                }
+            }
+            finally { Directory.Delete(senc, true); }
         }
 
         [Test]

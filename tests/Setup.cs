@@ -31,6 +31,15 @@ namespace Tests
 
         public static T Field<T>(object target, string name) => (T)target.GetType().GetField(name, All).GetValue(target);
 
+        /// <summary>A new SENC folder with one cell, GB6TEST1, holding a buoy of a class the demo data lacks.</summary>
+        public static string BuoySenc()
+        {
+            string senc = Path.Combine(Path.GetTempPath(), "senc-" + Guid.NewGuid());
+            Directory.CreateDirectory(senc);
+            File.WriteAllText(Path.Combine(senc, "GB6TEST1.000"), "CELL GB6TEST1\nPRODUCT PD_ENC\nUSAGE 6\nAGENCY 540\nUPDATE 0\nEXTENT 53.6 53.65 -0.1 0.0\nFEATURE 1 1 BOYCAR POINT 53.62 -0.05 | CATCAM=1\n");
+            return senc;
+        }
+
         public static string Output(Action action)
         {
             var old = Console.Out;

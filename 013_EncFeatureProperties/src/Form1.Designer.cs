@@ -119,6 +119,8 @@ namespace EncFeatureProperties
         {
             try
             {
+                listCells.Items.Clear();
+
                 // get cells
                 var geoRect = new ENCX.GeoRectClass();
                 geoRect.LatN = 90.0;

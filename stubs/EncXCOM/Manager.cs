@@ -33,7 +33,7 @@ namespace EncXCOM
             new Thread(() =>
             {
                 try { Install(cellFilePath); }
-                catch (Exception e) when (e is IOException || e is UnauthorizedAccessException) { OnMessage.Raise(Path.GetFileName(cellFilePath) + " could not be installed: " + e.Message); }
+                catch (Exception e) when (e is IOException || e is UnauthorizedAccessException || e is FormatException) { OnMessage.Raise(Path.GetFileName(cellFilePath) + " could not be installed: " + e.Message); }
                 finally
                 {
                     OnFinished.Raise();

@@ -1,5 +1,5 @@
-// Stand-in for the chart library's S-57 object classes and attributes: the acronyms the demo data
-// uses, with their names from the S-57 object catalogue and the products they belong to.
+// Stand-in for the chart library's S-57 object classes and attributes: any six-character acronym,
+// named from the S-57 object catalogue where the demo data uses it, and the products it belongs to.
 using System.Collections.Generic;
 using System.Runtime.InteropServices;
 using ENCX;
@@ -30,7 +30,7 @@ namespace EncXCOM
 
         public void Construct(string acronym)
         {
-            if (!Names.ContainsKey(acronym)) throw new COMException("Unknown object class " + acronym);
+            if (acronym == null || acronym.Length != 6) throw new COMException("Unknown object class " + acronym);
             Acronym = acronym;
         }
 

@@ -174,7 +174,7 @@ namespace EncXCOM
         }
     }
 
-    /// <summary>The features of one cell; a feature filter keeps only the features it names.</summary>
+    /// <summary>The features of one cell; a feature filter keeps only the features it names, or one of whose slaves it names.</summary>
     public class S57FeatureQuery
     {
         S57Manager manager;
@@ -206,7 +206,7 @@ namespace EncXCOM
                 foreach (var f in c.Features.Where(f => !slaves.Contains(f)))
                 {
                     var id = S57FeatureIdentifier.Of(f);
-                    if (filter == null || filter.Items.Cast<S57FeatureIdentifier>().Any(x => x.Is(f)) == filterInclude)
+                    if (filter == null || filter.Items.Cast<S57FeatureIdentifier>().Any(x => x.Is(f) || f.Slaves.Any(x.Is)) == filterInclude)
                         ids.Add(id);
                 }
                 return ids;

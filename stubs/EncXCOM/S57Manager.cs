@@ -20,6 +20,7 @@ namespace EncXCOM
         public List<ShorelineElement> Shoreline { get; private set; }
         internal readonly List<CatalogueObserver> Observers = new List<CatalogueObserver>();
         FileSystemWatcher watcher;
+        System.Threading.Timer reload;
 
         public void OpenSenc(Library library, string sencFolder) => OpenSencAndWVS(library, sencFolder, "");
 
@@ -79,11 +80,14 @@ namespace EncXCOM
             watcher = null;
             if (!string.IsNullOrEmpty(folder))
             {
+                // One change raises several events (a copy: Created, then Changed): reload once they stop.
+                reload = reload ?? new System.Threading.Timer(_ => Reload());
+                FileSystemEventHandler later = (s, e) => reload.Change(200, System.Threading.Timeout.Infinite);
                 watcher = new FileSystemWatcher(folder, "*.000");
-                watcher.Created += (s, e) => Reload();
-                watcher.Changed += (s, e) => Reload();
-                watcher.Deleted += (s, e) => Reload();
-                watcher.Renamed += (s, e) => Reload();
+                watcher.Created += later;
+                watcher.Changed += later;
+                watcher.Deleted += later;
+                watcher.Renamed += (s, e) => later(s, e);
                 watcher.EnableRaisingEvents = true;
             }
         }
