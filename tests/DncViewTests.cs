@@ -22,18 +22,23 @@ namespace Tests
             return Enumerable.Range(0, list.Items.Count).Select(i => list.Items[i] + "=" + list.GetItemCheckState(i)).ToArray();
         }
 
+        static void RightClick(Form form, double lat, double lon)
+        {
+            GeoPoint g = new GeoPointClass();
+            g.Lat = lat;
+            g.Lon = lon;
+            PixelPoint p = Program.Field<S57Draw>(form, "m_draw").GeoPix.Point(g);
+            Program.Call(form, "S57Control1_MouseClick", null, new MouseEventArgs(MouseButtons.Right, 1, (int)Math.Round(p.X), (int)Math.Round(p.Y), 0));
+            Program.Field<ContextMenuStrip>(form, "contextMenuStrip1").Close();
+            Program.Call(form, "mnuFeaturesAtPoint_Click", null, EventArgs.Empty);
+        }
+
         [Test]
         public void RightClickQueryShowsTheFeaturesThere()
         {
             using (var form = Open())
             {
-                GeoPoint g = new GeoPointClass();
-                g.Lat = 53.66;
-                g.Lon = -0.20;
-                PixelPoint p = Program.Field<S57Draw>(form, "m_draw").GeoPix.Point(g);
-                Program.Call(form, "S57Control1_MouseClick", null, new MouseEventArgs(MouseButtons.Right, 1, (int)Math.Round(p.X), (int)Math.Round(p.Y), 0));
-                Program.Field<ContextMenuStrip>(form, "contextMenuStrip1").Close();
-                Program.Call(form, "mnuFeaturesAtPoint_Click", null, EventArgs.Empty);
+                RightClick(form, 53.66, -0.20);
                 var window = Program.Field<Form>(form, "m_frmFeatures");
                 Assert.That(window.Text, Is.EqualTo("Features"));
                 string text = Program.Field<TextBox>(window, "tbDetails").Text;
@@ -47,6 +52,23 @@ namespace Tests
 
                 Program.Call(form, "mnuCoveragesAtPoint_Click", null, EventArgs.Empty);
                 StringAssert.Contains("name=\"ENV\" use=\"true\">Environment</Coverage>", Program.Field<TextBox>(Program.Field<Form>(form, "m_frmCoverages"), "tbDetails").Text);
+
+                RightClick(form, 53.62, -0.26); // on the DEPTHL edge, away from its vertices and middle
+                StringAssert.Contains("type=\"FT_Edge\" class=\"DEPTHL\"", Program.Field<TextBox>(window, "tbDetails").Text);
+            }
+        }
+
+        [Test]
+        public void ManageVpfWithoutTheChartManagementProgramSaysSo()
+        {
+            using (var form = Open())
+            {
+                var old = Console.Error;
+                var error = new System.IO.StringWriter();
+                Console.SetError(error);
+                try { Program.Call(form, "btnManageVPF_Click", null, EventArgs.Empty); }
+                finally { Console.SetError(old); }
+                Assert.That(error.ToString(), Does.StartWith("The chart management program of ").And.EndWith("\\Chart Management is not here\n"));
             }
         }
 

@@ -146,11 +146,13 @@ namespace EncXCOM
         uint magnify = 100;
         PixelRect rect = new PixelRect();
 
-        /// <summary>Opens the chart of that number; "" leaves the view blank.</summary>
+        /// <summary>Opens the chart of that number ("" leaves the view blank), keeping the view's place within the chart's size.</summary>
         public void OpenChart(RasManager manager, string number)
         {
             chart = number == "" ? null : manager.Find(number);
-            rect = new PixelRect { Width = rect.Width, Height = rect.Height };
+            var size = ChartSize;
+            rect.Left = Math.Max(0, Math.Min(rect.Left, size.Width));
+            rect.Top = Math.Max(0, Math.Min(rect.Top, size.Height));
         }
 
         public void OpenAtPositionOnPanel(RasManager manager, RasChartPanelIdentifier panel, GeoPoint position)

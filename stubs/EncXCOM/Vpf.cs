@@ -14,7 +14,6 @@ using System.Diagnostics;
 using System.Globalization;
 using System.IO;
 using System.Linq;
-using System.Runtime.InteropServices;
 using System.Text;
 using ENCX;
 
@@ -96,14 +95,14 @@ namespace EncXCOM
 
         /// <summary>
         /// Starts the chart management program found in the folder. That program is the maker's own
-        /// and is not part of this stand-in, so where the folder holds none this fails.
+        /// and is not rebuilt here: where the folder holds none, this says so on standard error.
         /// </summary>
         public void RunInstallApplication(string pathToApplication)
         {
             string folder = Paths.Resolve(pathToApplication);
             string program = Directory.Exists(folder) ? Directory.GetFiles(folder, "*.exe").FirstOrDefault() : null;
-            if (program == null) throw new COMException("The chart management program is not in " + pathToApplication);
-            Process.Start(program);
+            if (program == null) Console.Error.WriteLine("The chart management program of " + pathToApplication + " is not here");
+            else Process.Start(program);
         }
     }
 
@@ -141,8 +140,9 @@ namespace EncXCOM
                 var g = pix.FromPixel(x, y);
                 return S57Draw.Contains(points, g.Lat, g.Lon);
             }
-            return points.Any(p => { pix.ToPixel(p[0], p[1], out double px, out double py); return Math.Sqrt((px - x) * (px - x) + (py - y) * (py - y)) <= Radius; })
-                || (type == VPFFeatureType.FT_Edge && points.Zip(points.Skip(1), (a, b) => { var m = new[] { (a[0] + b[0]) / 2, (a[1] + b[1]) / 2 }; pix.ToPixel(m[0], m[1], out double px, out double py); return Math.Sqrt((px - x) * (px - x) + (py - y) * (py - y)) <= Radius; }).Any(n => n));
+            var pixels = points.Select(p => { pix.ToPixel(p[0], p[1], out double px, out double py); return new[] { px, py }; }).ToList();
+            return pixels.Any(p => Math.Sqrt((p[0] - x) * (p[0] - x) + (p[1] - y) * (p[1] - y)) <= Radius)
+                || (type == VPFFeatureType.FT_Edge && pixels.Zip(pixels.Skip(1), (a, b) => Segment.Distance(x, y, a, b)).Any(d => d <= Radius));
         }
 
         /// <summary>The features of the used coverages, of the shown feature types, at the pixel, as XML with \n line ends.</summary>
