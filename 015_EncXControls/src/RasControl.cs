@@ -401,13 +401,14 @@ public class RasControl : System.Windows.Forms.UserControl {
     if (m_rasDraw == null) {
       return;
     }
-    ScrollTo(e.NewValue, vScrollBar.Value, false);
+    // Forced: for a thumb drag Mono has already set the bar's Value to NewValue.
+    ScrollTo(e.NewValue, vScrollBar.Value, true);
   }
   private void vScrollBar_Scroll(object sender, System.Windows.Forms.ScrollEventArgs e) {
     if (m_rasDraw == null) {
       return;
     }
-    ScrollTo(hScrollBar.Value, e.NewValue, false);
+    ScrollTo(hScrollBar.Value, e.NewValue, true);
   }
   private void ScrollTo(int xPos, int yPos, bool bForceScroll) {
     // Skips the redraw when nothing changed, unless forced.

@@ -39,4 +39,29 @@ Public Class RasterTests
             Assert.That(CType(Setup.Field(form, "Label2"), Label).Text, [Is].EqualTo("Dongle " & vbNewLine & "State DS_NotFound"))
         End Using
     End Sub
+
+    ''' <summary>A thumb dragged as Mono reports it: the bar holds the new Value before Scroll is raised.</summary>
+    Private Shared Sub DragThumb(bar As ScrollBar, value As Integer)
+        bar.Value = value
+        bar.GetType().GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bar, {New ScrollEventArgs(ScrollEventType.ThumbTrack, value)})
+    End Sub
+
+    <Test>
+    Public Sub DraggedThumbsMoveTheViewAndGoAgainKeepsItsPlace()
+        Using form As New Samples.FormRas()
+            form.Show()
+            Dim control As EncXControls.RasControl = Setup.Field(form, "RasControl1")
+            Dim draw As ENCX.RasDraw = Setup.Field(form, "draw")
+            CType(Setup.Field(form, "TextBox1"), TextBox).Text = "2"
+            Dim go As Button = Setup.Field(form, "Button2")
+            go.PerformClick()
+            DragThumb(control.hScrollBar, 1000)
+            DragThumb(control.vScrollBar, 2000)
+            Assert.That(draw.GetRect().Left, [Is].EqualTo(1000))
+            Assert.That(draw.GetRect().Top, [Is].EqualTo(2000))
+            go.PerformClick()
+            Assert.That(draw.GetRect().Left, [Is].EqualTo(control.hScrollBar.Value).And.EqualTo(1000))
+            Assert.That(draw.GetRect().Top, [Is].EqualTo(control.vScrollBar.Value).And.EqualTo(2000))
+        End Using
+    End Sub
 End Class
