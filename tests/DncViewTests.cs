@@ -24,11 +24,7 @@ namespace Tests
 
         static void RightClick(Form form, double lat, double lon)
         {
-            GeoPoint g = new GeoPointClass();
-            g.Lat = lat;
-            g.Lon = lon;
-            PixelPoint p = Program.Field<S57Draw>(form, "m_draw").GeoPix.Point(g);
-            Program.Call(form, "S57Control1_MouseClick", null, new MouseEventArgs(MouseButtons.Right, 1, (int)Math.Round(p.X), (int)Math.Round(p.Y), 0));
+            Program.Call(form, "S57Control1_MouseClick", null, Program.MouseAt(form, MouseButtons.Right, 1, lat, lon));
             Program.Field<ContextMenuStrip>(form, "contextMenuStrip1").Close();
             Program.Call(form, "mnuFeaturesAtPoint_Click", null, EventArgs.Empty);
         }

@@ -10,14 +10,7 @@ namespace Tests
     /// <summary>017: a click on the chart gives the HTML pages of the features there.</summary>
     public class FeaturesAtPointTests
     {
-        static void Click(Form form, double lat, double lon)
-        {
-            GeoPoint g = new GeoPointClass();
-            g.Lat = lat;
-            g.Lon = lon;
-            PixelPoint p = Program.Field<S57Draw>(form, "m_draw").GeoPix.Point(g);
-            Program.Call(form, "OnControlMouseClick", null, new MouseEventArgs(MouseButtons.Left, 1, (int)Math.Round(p.X), (int)Math.Round(p.Y), 0));
-        }
+        static void Click(Form form, double lat, double lon) => Program.Call(form, "OnControlMouseClick", null, Program.MouseAt(form, MouseButtons.Left, 1, lat, lon));
 
         static string Page(object featuresAtPoint, string url) => Program.Field<HTMLGenerator>(featuresAtPoint, "_htmlGenerator").HTML(url);
 

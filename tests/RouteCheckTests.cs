@@ -23,14 +23,7 @@ namespace Tests
         [TearDown]
         public void Close() => form.Dispose();
 
-        void DoubleClick(double lat, double lon)
-        {
-            GeoPoint g = new GeoPointClass();
-            g.Lat = lat;
-            g.Lon = lon;
-            PixelPoint p = Program.Field<S57Draw>(form, "m_draw").GeoPix.Point(g);
-            Program.Call(form, "OnControlMouseDoubleClick", null, new MouseEventArgs(MouseButtons.Left, 2, (int)Math.Round(p.X), (int)Math.Round(p.Y), 0));
-        }
+        void DoubleClick(double lat, double lon) => Program.Call(form, "OnControlMouseDoubleClick", null, Program.MouseAt(form, MouseButtons.Left, 2, lat, lon));
 
         string Label => Program.Field<Label>(form, "lblTimeTaken").Text;
 

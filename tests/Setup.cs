@@ -3,6 +3,7 @@ using System.Diagnostics;
 using System.IO;
 using System.Linq;
 using System.Reflection;
+using System.Windows.Forms;
 using NUnit.Framework;
 
 namespace Tests
@@ -30,6 +31,16 @@ namespace Tests
         }
 
         public static T Field<T>(object target, string name) => (T)target.GetType().GetField(name, All).GetValue(target);
+
+        /// <summary>A mouse event at the pixel of the position in the view of the form's S57Draw, m_draw.</summary>
+        public static MouseEventArgs MouseAt(object form, MouseButtons button, int clicks, double lat, double lon)
+        {
+            ENCX.GeoPoint g = new ENCX.GeoPointClass();
+            g.Lat = lat;
+            g.Lon = lon;
+            ENCX.PixelPoint p = Field<ENCX.S57Draw>(form, "m_draw").GeoPix.Point(g);
+            return new MouseEventArgs(button, clicks, (int)Math.Round(p.X), (int)Math.Round(p.Y), 0);
+        }
 
         /// <summary>A new SENC folder with one cell, GB6TEST1, holding a buoy of a class the demo data lacks.</summary>
         public static string BuoySenc()

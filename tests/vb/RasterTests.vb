@@ -23,23 +23,6 @@ Public Class RasterTests
         End Using
     End Sub
 
-    <Test>
-    Public Sub ChartChosenByNumberShowsAtItsSizeAndMagnifies()
-        Using form As New Samples.FormRas()
-            form.Show()
-            Dim control As EncXControls.RasControl = Setup.Field(form, "RasControl1")
-            Dim draw As ENCX.RasDraw = Setup.Field(form, "draw")
-            CType(Setup.Field(form, "TextBox1"), TextBox).Text = "2"
-            CType(Setup.Field(form, "Button2"), Button).PerformClick()
-            Assert.That(draw.ChartSize.Width, [Is].EqualTo(4800))
-            Assert.That(control.hScrollBar.Maximum, [Is].EqualTo(4800))
-            CType(Setup.Field(form, "magnifyCtrl"), NumericUpDown).Value = 200
-            Assert.That(control.Magnify, [Is].EqualTo(200))
-            Assert.That(draw.ChartSize.Height, [Is].EqualTo(7200))
-            Assert.That(CType(Setup.Field(form, "Label2"), Label).Text, [Is].EqualTo("Dongle " & vbNewLine & "State DS_NotFound"))
-        End Using
-    End Sub
-
     ''' <summary>A thumb dragged as Mono reports it: the bar holds the new Value before Scroll is raised.</summary>
     Private Shared Sub DragThumb(bar As ScrollBar, value As Integer)
         bar.Value = value
@@ -47,7 +30,7 @@ Public Class RasterTests
     End Sub
 
     <Test>
-    Public Sub DraggedThumbsMoveTheViewAndGoAgainKeepsItsPlace()
+    Public Sub ChartChosenByNumberShowsAtItsSizeFollowsTheThumbsAndMagnifies()
         Using form As New Samples.FormRas()
             form.Show()
             Dim control As EncXControls.RasControl = Setup.Field(form, "RasControl1")
@@ -55,13 +38,19 @@ Public Class RasterTests
             CType(Setup.Field(form, "TextBox1"), TextBox).Text = "2"
             Dim go As Button = Setup.Field(form, "Button2")
             go.PerformClick()
+            Assert.That(draw.ChartSize.Width, [Is].EqualTo(4800))
+            Assert.That(control.hScrollBar.Maximum, [Is].EqualTo(4800))
             DragThumb(control.hScrollBar, 1000)
             DragThumb(control.vScrollBar, 2000)
             Assert.That(draw.GetRect().Left, [Is].EqualTo(1000))
             Assert.That(draw.GetRect().Top, [Is].EqualTo(2000))
             go.PerformClick()
-            Assert.That(draw.GetRect().Left, [Is].EqualTo(control.hScrollBar.Value).And.EqualTo(1000))
+            Assert.That(draw.GetRect().Left, [Is].EqualTo(control.hScrollBar.Value).And.EqualTo(1000), "Go again keeps the view's place")
             Assert.That(draw.GetRect().Top, [Is].EqualTo(control.vScrollBar.Value).And.EqualTo(2000))
+            CType(Setup.Field(form, "magnifyCtrl"), NumericUpDown).Value = 200
+            Assert.That(control.Magnify, [Is].EqualTo(200))
+            Assert.That(draw.ChartSize.Height, [Is].EqualTo(7200))
+            Assert.That(CType(Setup.Field(form, "Label2"), Label).Text, [Is].EqualTo("Dongle " & vbNewLine & "State DS_NotFound"))
         End Using
     End Sub
 End Class
