@@ -1,6 +1,6 @@
 // Stand-in for the chart library's display settings objects: the S-57 display settings, the world
 // shoreline (WVS) settings, the grid and its pens, and the palette. Each keeps the values it is
-// given; S57Draw reads them when it draws.
+// given (but those that select the cells' features, below); S57Draw reads them when it draws.
 using ENCX;
 
 namespace EncXCOM
