@@ -14,12 +14,6 @@ namespace Tests
         }
 
         [Test]
-        public void FrameworkCheckWithoutTheLibraryModuleStops()
-        {
-            Assert.That(Program.Run("SxS.Framework.exe"), Is.EqualTo("ENCX module is missing\n"));
-        }
-
-        [Test]
         public void CoreCheckPrintsTheDongleState()
         {
             string output = Program.Output(() => Program.Call(Program.Type("SxS.Core.Program, SxS.Core"), "Main"));

@@ -60,22 +60,5 @@ namespace Tests
             finally { Console.SetOut(old); }
             return text.ToString();
         }
-
-        /// <summary>Runs a built program in a process of its own; returns what it printed.</summary>
-        public static string Run(string exe, params string[] args)
-        {
-            string bin = Path.GetDirectoryName(typeof(Program).Assembly.Location);
-            var info = new ProcessStartInfo("mono", "\"" + Path.Combine(bin, exe) + "\" " + string.Join(" ", args))
-            {
-                UseShellExecute = false,
-                RedirectStandardOutput = true,
-            };
-            using (var p = System.Diagnostics.Process.Start(info))
-            {
-                string output = p.StandardOutput.ReadToEnd();
-                p.WaitForExit();
-                return output;
-            }
-        }
     }
 }

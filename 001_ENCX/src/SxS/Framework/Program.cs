@@ -8,14 +8,14 @@ namespace SxS.Framework {
     internal static class Program {
         [STAThread]
         private static void Main() {
-            // Exit before creating any ENCX object when neither the 32-bit nor the 64-bit support
-            // library is loaded in this process.
+            // The in-process library is loaded when the first ENCX object is created; exit when
+            // neither the 32-bit nor the 64-bit support library is then loaded in this process.
+            var library = new Library();
             if (!Process.GetCurrentProcess().Modules.Cast<ProcessModule>().Any(m => m.ModuleName.Equals("EncXCOM.dll", StringComparison.OrdinalIgnoreCase) || m.ModuleName.Equals("ENCX64.dll", StringComparison.OrdinalIgnoreCase))) {
                 Console.WriteLine("ENCX module is missing");
                 return;
             }
 
-            var library = new Library();
             library.OnDongleChange += () => {
                 Console.WriteLine("Dongle state {0}", library.Dongle.State);
                 if (library.Dongle.State == DongleState.DS_Active) {
