@@ -25,6 +25,11 @@ namespace Encx.Wpf.RasExample
             { new Polygon() { Stroke = System.Windows.Media.Brushes.Black, Width = 21, Height = 9, Fill = System.Windows.Media.Brushes.Orange, ToolTip = "A polygon ship", Points = (System.Windows.Media.PointCollection)new System.Windows.Media.PointCollectionConverter().ConvertFromString("-10,0 -4,0 -4,-3 4,-3 4,0 10,0 8,5 -8,5") }, new GeoPoint() { Lat = 53.69, Lon = -0.24 } },
         };
 
+        /// <summary>
+        /// The raster path setting, or the default folder where it is missing or blank
+        /// </summary>
+        string m_RasterPath;
+
         public MainWindow()
         {
             // Called outside the try so the Error text block exists when the catch writes to it.
@@ -32,8 +37,8 @@ namespace Encx.Wpf.RasExample
 
             try
             {
-                // Runs before RasterPath is read below, so a missing or blank setting is replaced
-                // with the SDK demo folder.
+                // Runs before the raster path is read below, so a missing or blank setting gives
+                // the SDK demo folder.
                 DefaultRasterPath();
 
                 // ENCX Library: Required to render chart content
@@ -41,7 +46,7 @@ namespace Encx.Wpf.RasExample
                 library.Construct("", "");
 
                 // Specify the folder containing chart folders and .000 files.
-                string rasterPath = ConfigurationManager.AppSettings["RasterPath"];
+                string rasterPath = m_RasterPath;
 
                 // ENCX RasManager - Required to open raster charts
                 RasManager mgr = new RasManager();
@@ -68,7 +73,8 @@ namespace Encx.Wpf.RasExample
         /// </summary>
         private void DefaultRasterPath()
         {
-            if (String.IsNullOrWhiteSpace(ConfigurationManager.AppSettings["RasterPath"]))
+            m_RasterPath = ConfigurationManager.AppSettings["RasterPath"];
+            if (String.IsNullOrWhiteSpace(m_RasterPath))
             {
                 string programFilesFolder;
                 // On a 64-bit OS the default folder is looked for under the 32-bit Program Files
@@ -78,8 +84,7 @@ namespace Encx.Wpf.RasExample
                 else
                     programFilesFolder = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles);
 
-                string defaultPath = System.IO.Path.Combine(programFilesFolder, "ENCX SDK", "renc_demo");
-                ConfigurationManager.AppSettings["RasterPath"] = defaultPath;
+                m_RasterPath = System.IO.Path.Combine(programFilesFolder, "ENCX SDK", "renc_demo");
             }
         }
 

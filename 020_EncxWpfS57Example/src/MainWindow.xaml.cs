@@ -16,6 +16,9 @@ namespace Encx.Wpf.S57Example
         // Keep track of the overlay shapes
         private Dictionary<Shape, GeoPoint> m_Shapes;
 
+        // The SENC path setting, or the default folder where it is missing or blank
+        private string m_SencPath;
+
         public MainWindow()
         {
             // Each overlay shape maps to the chart position it marks. The callback halves the
@@ -90,7 +93,7 @@ namespace Encx.Wpf.S57Example
                 var init = new S57ManagerInitialisationData
                 {
                     ReadOnly = true,
-                    SencPath = ConfigurationManager.AppSettings["SencPath"]
+                    SencPath = m_SencPath
                 };
                 var s57Manager = new S57Manager();
                 s57Manager.OpenSenc2(encx, init);
@@ -139,15 +142,14 @@ namespace Encx.Wpf.S57Example
         private void DefaultSencPath()
         {
             // Only a missing or blank setting is replaced; a configured path is kept as it is.
-            if (string.IsNullOrWhiteSpace(ConfigurationManager.AppSettings["SencPath"]))
+            m_SencPath = ConfigurationManager.AppSettings["SencPath"];
+            if (string.IsNullOrWhiteSpace(m_SencPath))
             {
                 // On a 64-bit OS the SDK folder is looked for under the 32-bit Program Files
                 // directory.
                 var basePath = Environment.Is64BitOperatingSystem ? Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86)
                                                                   : Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles);
-                var path = System.IO.Path.Combine(basePath, "ENCX SDK", "senc_demo");
-
-                ConfigurationManager.AppSettings["SencPath"] = path;
+                m_SencPath = System.IO.Path.Combine(basePath, "ENCX SDK", "senc_demo");
             }
         }
 
