@@ -77,6 +77,23 @@ namespace Tests
         }
 
         [Test]
+        public void ASoundingOnTheRouteKeepsItsDepthUnderACommaCulture()
+        {
+            Program.Field<NumericUpDown>(form, "safetyDistanceCtrl").Value = 100;
+            var culture = System.Threading.Thread.CurrentThread.CurrentCulture;
+            System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("de-DE");
+            try
+            {
+                DoubleClick(53.66, -0.14);
+                DoubleClick(53.66, -0.10);
+                Wait();
+            }
+            finally { System.Threading.Thread.CurrentThread.CurrentCulture = culture; }
+            var sounding = List("_hits").Where(h => Program.Field<bool>(h, "drawCross")).SelectMany(h => Program.Field<IList>(h, "features").Cast<object>()).Single();
+            Assert.That(Program.Field<double?>(sounding, "soundingDepth"), Is.EqualTo(1.4));
+        }
+
+        [Test]
         public void RouteThroughARestrictedAreaGivesAWarningSegment()
         {
             DoubleClick(53.60, -0.44);

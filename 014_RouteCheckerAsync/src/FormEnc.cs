@@ -643,9 +643,8 @@ namespace RouteCheckerAsync
 	              	if(x.Element("Depth") != null)
 	              	{
 	              		string sDepth = x.Element("Depth").Value;
-	              		// double.Parse uses the current culture, so the decimal separator in Depth
-	              		// must match it.
-	              		fid.soundingDepth = double.Parse(sDepth);
+	              		// The route check writes Depth with a dot, whatever the current culture.
+	              		fid.soundingDepth = double.Parse(sDepth, System.Globalization.CultureInfo.InvariantCulture);
 	              	}
 	              	features.Add(fid);
 	              }
@@ -702,7 +701,7 @@ namespace RouteCheckerAsync
 	            	// With no point feature, a run whose start and end strings are identical is a
 	            	// single point, so it gets a cross instead of a square.
 	            	bool bDrawCross = sStart == sEnd;
-	            	_hits.Add(new Hit{hitPt = ptLegStart, areaType = areaType, features = features, routeLegIndex = nRouteLeg, drawCross = bDrawCross});
+	            	_hits.Add(new Hit{hitPt = ptLegStart, areaType = areaType, features = features, routeLegIndex = nRouteLeg, drawCross = bDrawCross, closestPoint = bClosestPoint});
 	            }
             }
           }
