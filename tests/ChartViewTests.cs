@@ -52,6 +52,16 @@ namespace Tests
                     Assert.That(At(bitmap, draw, 52.5, -1.5).ToArgb(), Is.EqualTo(Color.FromArgb(0xE6, 0xD7, 0xA8).ToArgb()), "land");
                     Assert.That(At(bitmap, draw, 54.3, 1.3).ToArgb(), Is.EqualTo(Color.FromArgb(0xB4, 0xD7, 0xF0).ToArgb()), "sea");
                 }
+                // Printed on a letter page (8.5 by 11 inches), the overlays are scaled to the whole page.
+                float[] scale = null;
+                S57Control.PaintOverlays overlays = (sender, g) => scale = g.Transform.Elements;
+                S57Control.PaintOverlaysEvent += overlays;
+                using (var page = new Bitmap(10, 10))
+                using (var g = Graphics.FromImage(page))
+                    control.PrintPage(new System.Drawing.Printing.PrintPageEventArgs(g, Rectangle.Empty, new Rectangle(0, 0, 850, 1100), null));
+                S57Control.PaintOverlaysEvent -= overlays;
+                Assert.That(scale[0] * draw.GetSize().Width, Is.EqualTo(8.5f * 96).Within(0.01));
+                Assert.That(scale[3] * draw.GetSize().Height, Is.EqualTo(11f * 96).Within(0.01));
             }
         }
 

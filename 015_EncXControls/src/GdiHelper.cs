@@ -69,12 +69,9 @@ namespace EncXControls {
       // Only the translation is carried over, truncated to whole pixels. Scale and rotation in the
       // transform are not applied to the HDC.
       int nOffsetY = (int)transform.OffsetY;
+      transform.Dispose();
       SetViewportOrg(nOffsetX, nOffsetY);
     }
-    ~GdiHelper() {
-      Release();
-    }
-
     public int HDC { get { return m_iphDC.ToInt32(); } }
     public IntPtr HDCIntPtr { get { return m_iphDC; } }
 
@@ -153,7 +150,8 @@ namespace EncXControls {
 
     /// <summary>
     /// Settings are restored before ReleaseHdc because the HDC is invalid afterwards. Zeroing the
-    /// handle makes a second Release, including the one from the finalizer, do nothing.
+    /// handle makes a second Release do nothing. There is no finalizer: by then the Graphics object
+    /// may be disposed or finalized, and it releases the HDC it handed out itself.
     /// </summary>
     public void Release() {
       if (m_iphDC.ToInt32() != 0) {

@@ -296,10 +296,10 @@ public class RasControl : System.Windows.Forms.UserControl {
     if (m_rasDraw == null) {
       return;
     }
-    // PageBounds is in hundredths of an inch, and this integer division drops the fraction: 850
-    // gives 8. Times the DPI this is the page size in device pixels, for example 8 * 600 = 4800.
-    double dXPixelsPerCM = e.PageBounds.Width / 100;
-    double dYPixelsPerCM = e.PageBounds.Height / 100;
+    // PageBounds is in hundredths of an inch: 850 gives 8.5. Times the DPI this is the page size in
+    // device pixels, for example 8.5 * 600 = 5100.
+    double dXPixelsPerCM = e.PageBounds.Width / 100.0;
+    double dYPixelsPerCM = e.PageBounds.Height / 100.0;
     double dPixXInInches = dXPixelsPerCM * e.Graphics.DpiX;
     double dPixYInInches = dYPixelsPerCM * e.Graphics.DpiY;
     GdiHelper dcGDI = new GdiHelper(e.Graphics);
@@ -351,6 +351,8 @@ public class RasControl : System.Windows.Forms.UserControl {
       Font fntDisplay = new Font("Arial", 12);
       Brush brush = new SolidBrush(Color.Blue);
       e.Graphics.DrawString("RAS Draw Control", fntDisplay, brush, 10, 10);
+      fntDisplay.Dispose();
+      brush.Dispose();
     }
   }
   /// <summary>

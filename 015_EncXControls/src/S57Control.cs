@@ -146,8 +146,8 @@ namespace EncXControls
         {
             if (m_s57Draw == null) return;
             // Convert the page bounds from 0.01 inch units to device units
-            double sx = e.PageBounds.Width  / 100;
-            double sy = e.PageBounds.Height / 100;
+            double sx = e.PageBounds.Width  / 100.0;
+            double sy = e.PageBounds.Height / 100.0;
             double inx = sx * e.Graphics.DpiX;
             double iny = sy * e.Graphics.DpiY;
 
@@ -214,6 +214,7 @@ namespace EncXControls
                 // Draw a black frame around the S57 image (not required)
                 Pen pen = new Pen(Color.Black);
                 e.Graphics.DrawRectangle(pen, 0, 0, s57Size.Width - 1, s57Size.Height - 1);
+                pen.Dispose();
 
                 if (PaintOverlaysEvent != null)
                 {
@@ -228,6 +229,8 @@ namespace EncXControls
                 Font font = new Font("Arial", 12.0f);
                 Brush brush = new SolidBrush(Color.Blue);
                 e.Graphics.DrawString("S57 Draw Control", font, brush, 10, 10);
+                font.Dispose();
+                brush.Dispose();
             }
 
         }
