@@ -166,8 +166,8 @@ Public Class FormEnc
 
     Private Sub ChartMouseHover(sender As Object, e As EventArgs) Handles S57Control1.MouseHover
         Dim pp As New PixelPoint()
-        pp.X = Control.MousePosition.X
-        pp.Y = Control.MousePosition.Y
+        pp.X = S57Control1.PointToClient(Control.MousePosition).X
+        pp.Y = S57Control1.PointToClient(Control.MousePosition).Y
 
         Dim depth As Double
         ' The depth is only meaningful when this returns True. It is written to the console, not
