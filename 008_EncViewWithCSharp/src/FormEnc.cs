@@ -159,6 +159,7 @@ namespace EncViewWithCSharp
             // inside the control and the rest outside.
             var pen1 = new Pen(Color.FromArgb(42, Color.Red), 100.0F);
             g.DrawRectangle(pen1, 0, 0, control.Width, control.Height);
+            pen1.Dispose();
             var geoPix = this.m_draw.GeoPix;
 
             // Draws a selected point.
@@ -179,6 +180,8 @@ namespace EncViewWithCSharp
                     g.FillPie(brush2, rect, 90.0F, 90.0F);
                     g.FillPie(brush1, rect, 180.0F, 90.0F);
                     g.FillPie(brush2, rect, 270.0F, 90.0F);
+                    brush1.Dispose();
+                    brush2.Dispose();
                 }
             }
 
@@ -207,6 +210,7 @@ namespace EncViewWithCSharp
                     g.DrawLines(pen2, points);
                 }
             }
+            pen2.Dispose();
 
             // Draws some areas.
             var geoAreaClass = new GeoAreaClass();
@@ -230,6 +234,8 @@ namespace EncViewWithCSharp
                     g.DrawPolygon(pen3, points);
                 }
             }
+            pen3.Dispose();
+            brush.Dispose();
         }
 
         /// <summary>
