@@ -54,6 +54,7 @@ namespace DNCView
       if ( disposing )
       {
         S57Control1.Dispose();
+        components.Dispose();
 
         CloseENCX();
       }
