@@ -368,6 +368,7 @@ namespace EncFeaturesAtPoint
                 textSencPath.Text = dlg.SelectedPath;
                 OpenSenc(textSencPath.Text);
             }
+            dlg.Dispose();
         }
     }
 }
