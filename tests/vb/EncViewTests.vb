@@ -30,7 +30,7 @@ Public Class EncViewTests
             Dim old = Console.Out
             Console.SetOut(output)
             Try
-                form.GetType().GetMethod("ChartMouseHover", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {chart, EventArgs.Empty})
+                Setup.Call(form, "ChartMouseHover", chart, EventArgs.Empty)
             Finally
                 Console.SetOut(old)
             End Try

@@ -6,7 +6,7 @@ Public Class RasterTests
     Public Sub RasListShowsEveryChartWithItsInformation()
         Using form As New RasList1.Form1()
             ' Not shown: Mono's DataGrid fails on gaining focus while it is still empty.
-            form.GetType().GetMethod("Form1_Load", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {form, EventArgs.Empty})
+            Setup.Call(form, "Form1_Load", form, EventArgs.Empty)
             ' 007 takes its RENC folder from SencPath, which in the tests names the S-57 one: the
             ' RENC opened again on the demo folder reaches the grid through the form's observer.
             CType(Setup.Field(form, "renc"), ENCX.RasManager).OpenRasFolder(Setup.Field(form, "libr"), "stubs/data/renc_demo")
@@ -26,7 +26,7 @@ Public Class RasterTests
     ''' <summary>A thumb dragged as Mono reports it: the bar holds the new Value before Scroll is raised.</summary>
     Private Shared Sub DragThumb(bar As ScrollBar, value As Integer)
         bar.Value = value
-        bar.GetType().GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bar, {New ScrollEventArgs(ScrollEventType.ThumbTrack, value)})
+        Setup.Call(bar, "OnScroll", New ScrollEventArgs(ScrollEventType.ThumbTrack, value))
     End Sub
 
     <Test>

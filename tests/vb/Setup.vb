@@ -12,4 +12,9 @@ Public Class Setup
         Dim f = target.GetType().GetField(name, All)
         Return If(f IsNot Nothing, f.GetValue(target), target.GetType().GetProperty(name, All).GetValue(target))
     End Function
+
+    ''' <summary>Calls a non-public method of a program's form or control, as its event would.</summary>
+    Public Shared Function [Call](target As Object, name As String, ParamArray args As Object()) As Object
+        Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
+    End Function
 End Class
