@@ -11,10 +11,10 @@ namespace ENCX
     [TypeLibType(TypeLibTypeFlags.FHidden)]
     public sealed class _IDongleObserverEvents_SinkHelper : _IDongleObserverEvents
     {
-        public _IDongleObserverEvents_OnDongleChangeEvtEventHandler m_OnDongleChangeEvtDelegate; // Event delegates
+        public _IDongleObserverEvents_OnDongleChangeEvtEventHandler m_OnDongleChangeEvtDelegate;
         public int m_dwCookie;
 
-        public void OnDongleChangeEvt() // Methods
+        public void OnDongleChangeEvt()
         {
             checked
             {
@@ -22,9 +22,7 @@ namespace ENCX
                 if (this.m_OnDongleChangeEvtDelegate != null)
                 {
                     this.m_OnDongleChangeEvtDelegate();
-                    return;
                 }
-                return;
             }
         }
 

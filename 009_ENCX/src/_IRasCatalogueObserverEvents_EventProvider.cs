@@ -13,7 +13,7 @@ namespace ENCX
         /// The container is held weakly so this provider does not keep the toolkit object alive.
         /// Init reads Target, so the container must still exist when the first handler is added.
         /// </summary>
-        private WeakReference m_wkConnectionPointContainer; // Fields
+        private WeakReference m_wkConnectionPointContainer;
         private ArrayList m_aEventSinkHelpers;
         private IConnectionPoint m_ConnectionPoint;
 
@@ -21,7 +21,7 @@ namespace ENCX
         /// Finds the connection point for this event interface and starts an empty sink list. It
         /// runs on the first add, and again on the next add after the last handler was removed.
         /// </summary>
-        private void Init() // Methods
+        private void Init()
         {
             IConnectionPoint connectionPoint_ = null;
             Guid riid_ = new Guid(new byte[]
@@ -103,20 +103,18 @@ namespace ENCX
                     if (m_aEventSinkHelpers != null)
                     {
                         var count_ = m_aEventSinkHelpers.Count;
-                        var num_ = 0;
-                        var num2_ = count_ - 1;
-                        for (var i_ = num_; i_ <= num2_; i_++)
+                        for (var i_ = 0; i_ < count_; i_++)
                         {
-                            var tmp0_ =
+                            var sinkHelper_ =
                                 (_IRasCatalogueObserverEvents_SinkHelper) m_aEventSinkHelpers[i_];
-                            if ((tmp0_.m_OnChangedDelegate != null) &&
-                                tmp0_.m_OnChangedDelegate.Equals(value))
+                            if ((sinkHelper_.m_OnChangedDelegate != null) &&
+                                sinkHelper_.m_OnChangedDelegate.Equals(value))
                             {
                                 // count_ was read before RemoveAt, so count_ == 1 means the list
                                 // is now empty. For example, 1 sink becomes 0, the connection
                                 // point is released, and the next add runs Init again.
                                 m_aEventSinkHelpers.RemoveAt(i_);
-                                m_ConnectionPoint.Unadvise(tmp0_.m_dwCookie);
+                                m_ConnectionPoint.Unadvise(sinkHelper_.m_dwCookie);
                                 if (count_ == 1)
                                 {
                                     Marshal.ReleaseComObject(m_ConnectionPoint);

@@ -11,10 +11,10 @@ namespace ENCX
     [TypeLibType(TypeLibTypeFlags.FHidden)]
     public sealed class _IRasCatalogueObserverEvents_SinkHelper : _IRasCatalogueObserverEvents
     {
-        public _IRasCatalogueObserverEvents_OnChangedEventHandler m_OnChangedDelegate; // Event delegates
+        public _IRasCatalogueObserverEvents_OnChangedEventHandler m_OnChangedDelegate;
         public int m_dwCookie;
 
-        public void OnChanged() // Methods
+        public void OnChanged()
         {
             checked
             {
@@ -22,9 +22,7 @@ namespace ENCX
                 if (this.m_OnChangedDelegate != null)
                 {
                     this.m_OnChangedDelegate();
-                    return;
                 }
-                return;
             }
         }
 

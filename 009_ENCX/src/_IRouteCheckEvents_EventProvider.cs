@@ -13,7 +13,7 @@ namespace ENCX
         /// The container is held weakly so this provider does not keep the toolkit object alive.
         /// Init reads Target, so the container must still exist when the first handler is added.
         /// </summary>
-        private WeakReference m_wkConnectionPointContainer; // Fields
+        private WeakReference m_wkConnectionPointContainer;
         private ArrayList m_aEventSinkHelpers;
         private IConnectionPoint m_ConnectionPoint;
 
@@ -21,7 +21,7 @@ namespace ENCX
         /// Finds the connection point for the route check events and starts one sink list shared by
         /// both events. It runs on the first add of either kind.
         /// </summary>
-        private void Init() // Methods
+        private void Init()
         {
             IConnectionPoint connectionPoint_ = null;
             Guid riid_ = new Guid(new byte[]
@@ -103,20 +103,18 @@ namespace ENCX
                     if (m_aEventSinkHelpers != null)
                     {
                         var count_ = m_aEventSinkHelpers.Count;
-                        var num_ = 0;
-                        var num2_ = count_ - 1;
-                        for (var i_ = num_; i_ <= num2_; i_++)
+                        for (var i_ = 0; i_ < count_; i_++)
                         {
-                            var tmp0_ =
+                            var sinkHelper_ =
                                 (_IRouteCheckEvents_SinkHelper) m_aEventSinkHelpers[i_];
-                            if ((tmp0_.m_OnCheckCompleteDelegate != null) &&
-                                tmp0_.m_OnCheckCompleteDelegate.Equals(value))
+                            if ((sinkHelper_.m_OnCheckCompleteDelegate != null) &&
+                                sinkHelper_.m_OnCheckCompleteDelegate.Equals(value))
                             {
                                 // count_ counts sinks of both kinds. With 1 complete and 1 failed
                                 // sink, count_ is 2, so the connection point stays; it is released
                                 // only when the very last sink goes.
                                 m_aEventSinkHelpers.RemoveAt(i_);
-                                m_ConnectionPoint.Unadvise(tmp0_.m_dwCookie);
+                                m_ConnectionPoint.Unadvise(sinkHelper_.m_dwCookie);
                                 if (count_ == 1)
                                 {
                                     Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -192,19 +190,17 @@ namespace ENCX
                     if (m_aEventSinkHelpers != null)
                     {
                         var count_ = m_aEventSinkHelpers.Count;
-                        var num_ = 0;
-                        var num2_ = count_ - 1;
-                        for (var i_ = num_; i_ <= num2_; i_++)
+                        for (var i_ = 0; i_ < count_; i_++)
                         {
-                            var tmp0_ =
+                            var sinkHelper_ =
                                 (_IRouteCheckEvents_SinkHelper) m_aEventSinkHelpers[i_];
-                            if ((tmp0_.m_OnCheckFailedDelegate != null) &&
-                                tmp0_.m_OnCheckFailedDelegate.Equals(value))
+                            if ((sinkHelper_.m_OnCheckFailedDelegate != null) &&
+                                sinkHelper_.m_OnCheckFailedDelegate.Equals(value))
                             {
                                 // count_ counts sinks of both kinds, so the connection point is
                                 // released only when no sink of either kind is left.
                                 m_aEventSinkHelpers.RemoveAt(i_);
-                                m_ConnectionPoint.Unadvise(tmp0_.m_dwCookie);
+                                m_ConnectionPoint.Unadvise(sinkHelper_.m_dwCookie);
                                 if (count_ == 1)
                                 {
                                     Marshal.ReleaseComObject(m_ConnectionPoint);

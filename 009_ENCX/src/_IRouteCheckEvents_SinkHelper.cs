@@ -11,11 +11,11 @@ namespace ENCX
     [ClassInterface(ClassInterfaceType.None)]
     public sealed class _IRouteCheckEvents_SinkHelper : _IRouteCheckEvents
     {
-        public _IRouteCheckEvents_OnCheckCompleteEventHandler m_OnCheckCompleteDelegate; // Event delegates
+        public _IRouteCheckEvents_OnCheckCompleteEventHandler m_OnCheckCompleteDelegate;
         public _IRouteCheckEvents_OnCheckFailedEventHandler m_OnCheckFailedDelegate;
         public int m_dwCookie;
 
-        public void OnCheckComplete(string msg) // Methods
+        public void OnCheckComplete(string msg)
         {
             checked
             {
@@ -24,13 +24,11 @@ namespace ENCX
                 if (this.m_OnCheckCompleteDelegate != null)
                 {
                     this.m_OnCheckCompleteDelegate(msg);
-                    return;
                 }
-                return;
             }
         }
 
-        public void OnCheckFailed(string msg) // Methods
+        public void OnCheckFailed(string msg)
         {
             checked
             {
@@ -39,9 +37,7 @@ namespace ENCX
                 if (this.m_OnCheckFailedDelegate != null)
                 {
                     this.m_OnCheckFailedDelegate(msg);
-                    return;
                 }
-                return;
             }
         }
 

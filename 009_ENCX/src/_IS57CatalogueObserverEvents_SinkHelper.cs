@@ -11,10 +11,10 @@ namespace ENCX
     [ClassInterface(ClassInterfaceType.None)]
     public sealed class _IS57CatalogueObserverEvents_SinkHelper : _IS57CatalogueObserverEvents
     {
-        public _IS57CatalogueObserverEvents_OnChangedEventHandler m_OnChangedDelegate; // Event delegates
+        public _IS57CatalogueObserverEvents_OnChangedEventHandler m_OnChangedDelegate;
         public int m_dwCookie;
 
-        public void OnChanged() // Methods
+        public void OnChanged()
         {
             checked
             {
@@ -22,9 +22,7 @@ namespace ENCX
                 if (this.m_OnChangedDelegate != null)
                 {
                     this.m_OnChangedDelegate();
-                    return;
                 }
-                return;
             }
         }
 

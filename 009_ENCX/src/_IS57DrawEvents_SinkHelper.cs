@@ -11,11 +11,10 @@ namespace ENCX
     [ClassInterface(ClassInterfaceType.None)]
     public sealed class _IS57DrawEvents_SinkHelper : _IS57DrawEvents
     {
-        public _IS57DrawEvents_OnDrawLayerEventHandler m_OnDrawLayerDelegate; // Event delegates
+        public _IS57DrawEvents_OnDrawLayerEventHandler m_OnDrawLayerDelegate;
         public int m_dwCookie;
 
-        public void OnDrawLayer(int layer, S57CallBackDrawAction action, S57ProductAndUsage product, byte usage)
-            // Methods
+        public void OnDrawLayer(int hDC, S57CallBackDrawAction action, S57ProductAndUsage productAndUsage, byte layer)
         {
             checked
             {
@@ -23,10 +22,8 @@ namespace ENCX
                 // is ignored.
                 if (this.m_OnDrawLayerDelegate != null)
                 {
-                    this.m_OnDrawLayerDelegate(layer, action, product, usage);
-                    return;
+                    this.m_OnDrawLayerDelegate(hDC, action, productAndUsage, layer);
                 }
-                return;
             }
         }
 
