@@ -24,7 +24,7 @@ namespace SxS.Core
             // process, so the library object below is only created when it is present.
             if (encxModule == null) return;
 
-            ENCX.Library library = new Library();
+            var library = new Library();
 
             // Any dongle change is reported as no active dongle and ends the thread, whatever the
             // new state.
@@ -32,7 +32,6 @@ namespace SxS.Core
             {
                 Console.WriteLine("No active dongle found");
                 Application.ExitThread();
-                return;
             };
 
             Action checkDongle = () =>
