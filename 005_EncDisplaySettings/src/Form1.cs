@@ -164,9 +164,9 @@ namespace EncDisplaySettings
                 // Clearing first stops the previous frame showing where the chart draws nothing.
                 graphics.Clear(Color.DarkGray);
                 // The device context must be released before the Graphics is disposed.
-                IntPtr intPtr = graphics.GetHdc();
-                m_s57draw.Draw(intPtr.ToInt32());
-                graphics.ReleaseHdc(intPtr);
+                IntPtr hdc = graphics.GetHdc();
+                m_s57draw.Draw(hdc.ToInt32());
+                graphics.ReleaseHdc(hdc);
             }
             // Offset by the menu height, matching ChartPoint.
             e.Graphics.DrawImage(backgroundImage, 0, menuStrip1.Height);
