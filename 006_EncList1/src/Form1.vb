@@ -99,15 +99,15 @@ Public Class Form1
 
     Private Sub RebuildList()
         Dim usages As New ENCX.S57ProductAndUsages
-        ' Requests intended usages 1 through 7 inclusive, all for product value 1.
+        ' Requests intended usages 1 through 7 inclusive, all for the ENC product.
         Dim usage As Byte = 1
         Do
             Dim pnu As New ENCX.S57ProductAndUsage
-            pnu.Product = CType(1, ENCX.S57Product)
+            pnu.Product = ENCX.S57Product.PD_ENC
             pnu.IntendedUsage = usage
             usages.Add(pnu)
-            usage += CByte(1)
-        Loop While usage <= 7UI
+            usage += 1
+        Loop While usage <= 7
 
         ' A rectangle covering the whole globe, so no cell is left out because of where it lies.
         Dim gr As New ENCX.GeoRect
