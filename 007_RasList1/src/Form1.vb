@@ -68,10 +68,10 @@ Partial Public Class Form1
             DataGrid1.ReadOnly = True
 
             'Adjust grid width to scale based on the form
-            Using graphicSettingAcquirer As Drawing.Graphics = DataGrid1.CreateGraphics()
+            Using ScaledGraphics As Drawing.Graphics = DataGrid1.CreateGraphics()
                 ' Scales the default width by screen DPI, e.g. 75 pixels at 120 DPI gives 75 * 120
                 ' / 96 = 93.75, stored as 94.
-                DataGrid1.PreferredColumnWidth = DataGrid1.PreferredColumnWidth * graphicSettingAcquirer.DpiX / 96.0!
+                DataGrid1.PreferredColumnWidth = DataGrid1.PreferredColumnWidth * ScaledGraphics.DpiX / 96.0!
             End Using
 
             'set the datasource to the datatable.
@@ -115,7 +115,6 @@ Partial Public Class Form1
         ' The indices here must match the column order in Form1_Load, because the row is filled by
         ' position.
         Dim row(23) As Object
-        Dim item As New ListViewItem
         row(0) = cht.Number
         row(1) = cht.CountryOfOrigin
         row(2) = cht.Description
