@@ -71,7 +71,7 @@ namespace EncViewWithCSharp
             this.ClientSize = new Size(864, 813);
             this.Controls.Add(this.S57Control1);
             this.Controls.Add(this.Label2);
-            this.Name = nameof (FormEnc);
+            this.Name = "FormEnc";
             this.Text = "ENCX Sample - using the ENC control from C#";
             this.ResumeLayout(false);
         }
@@ -80,15 +80,15 @@ namespace EncViewWithCSharp
         {
             get
             {
-                var s1 = System.Configuration.ConfigurationManager.AppSettings["SencPath"];
-                if (string.IsNullOrWhiteSpace(s1))
+                var sencPath = System.Configuration.ConfigurationManager.AppSettings["SencPath"];
+                if (string.IsNullOrWhiteSpace(sencPath))
                 {
                     // Used when the SencPath setting is missing or blank. On a 64-bit OS this is
                     // the Program Files (x86) folder, otherwise Program Files.
                     return Path.Combine(Environment.Is64BitOperatingSystem ? Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86) : Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles), "ENCX SDK\\senc_demo");
                 }
 
-                return s1;
+                return sencPath;
             }
         }
 
@@ -116,7 +116,7 @@ namespace EncViewWithCSharp
             this.m_draw.SetPositionAndScale(newPosition);
             this.S57Control1.Init(this.m_draw, this.m_lib.Dongle);
             this.m_dongleNotify.Register(this.m_lib.Dongle);
-            this.m_dongleNotify.OnDongleChangeEvt += this.m_notify_OnDongleChangeEvt;
+            this.m_dongleNotify.OnDongleChangeEvt += this.m_dongleNotify_OnDongleChangeEvt;
             this.m_catNotify.Register(this.m_senc);
             this.m_catNotify.OnChanged += this.m_catNotify_OnChanged;
             this.S57Control1.MouseClick += this.OnControlMouseClick;
@@ -138,8 +138,8 @@ namespace EncViewWithCSharp
         private void OnControlMouseClick(object sender, MouseEventArgs e)
         {
             var pixelPoint = new PixelPointClass();
-            pixelPoint.X = (float)e.X;
-            pixelPoint.Y = (float)e.Y;
+            pixelPoint.X = e.X;
+            pixelPoint.Y = e.Y;
             // Kept as a geographic point and converted back on each paint, so the marker stays at
             // the same chart position when the view changes.
             this.m_geopointLastClicked = this.m_draw.GeoPix.GeoPointFromPixelPoint(pixelPoint);
@@ -157,9 +157,9 @@ namespace EncViewWithCSharp
             var control = (S57Control)obj;
             // The pen is centred on the edge, so a 100-wide stroke puts about 50 px of faint red
             // inside the control and the rest outside.
-            var pen1 = new Pen(Color.FromArgb(42, Color.Red), 100.0F);
-            g.DrawRectangle(pen1, 0, 0, control.Width, control.Height);
-            pen1.Dispose();
+            var borderPen = new Pen(Color.FromArgb(42, Color.Red), 100.0F);
+            g.DrawRectangle(borderPen, 0, 0, control.Width, control.Height);
+            borderPen.Dispose();
             var geoPix = this.m_draw.GeoPix;
 
             // Draws a selected point.
@@ -170,34 +170,34 @@ namespace EncViewWithCSharp
                 // in the view.
                 if (geoPix.PointInView)
                 {
-                    var brush1 = new SolidBrush(Color.FromArgb(64, Color.Chocolate));
-                    var brush2 = new SolidBrush(Color.FromArgb(64, Color.DarkOrchid));
+                    var chocolateBrush = new SolidBrush(Color.FromArgb(64, Color.Chocolate));
+                    var orchidBrush = new SolidBrush(Color.FromArgb(64, Color.DarkOrchid));
                     // A 21x21 square centred on the point. A click at (100,50) gives a square from
                     // (90,40) to (110,60).
                     var rect = new Rectangle((int)pixelPoint.X - 10, (int)pixelPoint.Y - 10, 21, 21);
                     // The quadrants alternate two colours.
-                    g.FillPie(brush1, rect, 0.0F, 90.0F);
-                    g.FillPie(brush2, rect, 90.0F, 90.0F);
-                    g.FillPie(brush1, rect, 180.0F, 90.0F);
-                    g.FillPie(brush2, rect, 270.0F, 90.0F);
-                    brush1.Dispose();
-                    brush2.Dispose();
+                    g.FillPie(chocolateBrush, rect, 0.0F, 90.0F);
+                    g.FillPie(orchidBrush, rect, 90.0F, 90.0F);
+                    g.FillPie(chocolateBrush, rect, 180.0F, 90.0F);
+                    g.FillPie(orchidBrush, rect, 270.0F, 90.0F);
+                    chocolateBrush.Dispose();
+                    orchidBrush.Dispose();
                 }
             }
 
             // Draws some lines.
-            var geoPointClass1 = new GeoPointClass();
-            geoPointClass1.Lat = 53.8;
-            geoPointClass1.Lon = -0.28;
-            var geoPointClass2 = new GeoPointClass();
-            geoPointClass2.Lat = 53.7;
-            geoPointClass2.Lon = -0.11;
-            var geoLineClass = new GeoLineClass();
-            geoLineClass.LineType = GeoLineType.GL_Geo;
-            geoLineClass.Point1 = geoPointClass1;
-            geoLineClass.Point2 = geoPointClass2;
-            var polyLines = geoPix.Line(geoLineClass);
-            var pen2 = new Pen(Color.Orange, 2.0F);
+            var lineStart = new GeoPointClass();
+            lineStart.Lat = 53.8;
+            lineStart.Lon = -0.28;
+            var lineEnd = new GeoPointClass();
+            lineEnd.Lat = 53.7;
+            lineEnd.Lon = -0.11;
+            var geoLine = new GeoLineClass();
+            geoLine.LineType = GeoLineType.GL_Geo;
+            geoLine.Point1 = lineStart;
+            geoLine.Point2 = lineEnd;
+            var polyLines = geoPix.Line(geoLine);
+            var linePen = new Pen(Color.Orange, 2.0F);
             foreach (PixelPoints pixelPoints in polyLines)
             {
                 // DrawLines needs at least two points, so shorter pieces are skipped.
@@ -207,20 +207,20 @@ namespace EncViewWithCSharp
                     var index = 0;
                     foreach (PixelPoint pixelPoint in pixelPoints)
                         points[index++] = new PointF(pixelPoint.X, pixelPoint.Y);
-                    g.DrawLines(pen2, points);
+                    g.DrawLines(linePen, points);
                 }
             }
-            pen2.Dispose();
+            linePen.Dispose();
 
             // Draws some areas.
-            var geoAreaClass = new GeoAreaClass();
-            geoAreaClass.Points.AddLatLon(53.82, -0.27);
-            geoAreaClass.Points.AddLatLon(53.68, -0.2);
-            geoAreaClass.Points.AddLatLon(53.84, -0.12);
-            geoAreaClass.Points.AddLatLon(53.6, -0.2);
-            var polyAreas = geoPix.Area(geoAreaClass);
-            var pen3 = new Pen(Color.Purple);
-            var brush = new SolidBrush(Color.FromArgb(64, Color.Purple));
+            var geoArea = new GeoAreaClass();
+            geoArea.Points.AddLatLon(53.82, -0.27);
+            geoArea.Points.AddLatLon(53.68, -0.2);
+            geoArea.Points.AddLatLon(53.84, -0.12);
+            geoArea.Points.AddLatLon(53.6, -0.2);
+            var polyAreas = geoPix.Area(geoArea);
+            var areaPen = new Pen(Color.Purple);
+            var areaBrush = new SolidBrush(Color.FromArgb(64, Color.Purple));
             foreach (PixelPoints pixelPoints in polyAreas)
             {
                 // An area needs at least three points, so shorter pieces are skipped.
@@ -230,18 +230,18 @@ namespace EncViewWithCSharp
                     var index = 0;
                     foreach (PixelPoint pixelPoint in pixelPoints)
                         points[index++] = new PointF(pixelPoint.X, pixelPoint.Y);
-                    g.FillPolygon(brush, points);
-                    g.DrawPolygon(pen3, points);
+                    g.FillPolygon(areaBrush, points);
+                    g.DrawPolygon(areaPen, points);
                 }
             }
-            pen3.Dispose();
-            brush.Dispose();
+            areaPen.Dispose();
+            areaBrush.Dispose();
         }
 
         /// <summary>
         /// Chart data depends on the dongle state, so the chart is redrawn as well as the label.
         /// </summary>
-        private void m_notify_OnDongleChangeEvt()
+        private void m_dongleNotify_OnDongleChangeEvt()
         {
             this.UpdateDongleLabel();
             this.S57Control1.Invalidate();
