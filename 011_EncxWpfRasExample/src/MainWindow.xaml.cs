@@ -95,17 +95,17 @@ namespace Encx.Wpf.RasExample
         {
             // For each marker, the first visible chart whose pixel rectangle holds the point
             // places it and stops the search; each rejecting chart hides it until one accepts.
-            foreach (var meApe in m_Shapes)
+            foreach (var marker in m_Shapes)
             {
-                var pos = meApe.Value;
-                var overlayShape = meApe.Key;
+                var pos = marker.Value;
+                var overlayShape = marker.Key;
 
                 GeoPixCollection geoPix = RasViewport.RasDraw.VisibleGeoPix;
 
                 foreach (GeoPix g in geoPix)
                 {
                     // Where does it go?
-                    PixelPoint point = g.Point(meApe.Value);
+                    PixelPoint point = g.Point(pos);
 
                     // Check it falls within the current chart (simplified: ignores chart scamin boundries)
                     PixelRect pixelRect = RasViewport.RasDraw.GetRect();
