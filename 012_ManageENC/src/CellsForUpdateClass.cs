@@ -13,7 +13,6 @@ namespace ManageENC
 	[ComImport]
 	public class CellsForUpdateClass : ICellsForUpdate, CellsForUpdate
 	{
-		// Methods
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(1)]
 		public virtual extern void Add([In, MarshalAs(UnmanagedType.BStr)] string sCellName);
 	}

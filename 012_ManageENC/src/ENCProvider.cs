@@ -5,7 +5,6 @@ namespace ManageENC
 	/// </summary>
 	public enum ENCProvider
 	{
-		// Fields
 		EP_AVCS = 2,
 		EP_NOAA = 0,
 		EP_PRIMAR = 1

@@ -13,7 +13,6 @@ namespace ManageENC
     [ComImport]
 	public interface ICell
 	{
-		// Properties
 		[DispId(1)]
 		string Name
 		{

@@ -9,7 +9,6 @@ namespace ManageENC
     [ComImport]
 	public interface ICells : IEnumerable
 	{
-		// Properties
 		[DispId(0)]
 		ICell this[[In, MarshalAs(UnmanagedType.Struct)] object vtIndex]
 		{

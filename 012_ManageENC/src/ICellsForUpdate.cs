@@ -11,7 +11,6 @@ namespace ManageENC
     [ComImport]
 	public interface ICellsForUpdate
 	{
-		// Methods
 		[DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
 		void Add([In, MarshalAs(UnmanagedType.BStr)] string sCellName);
 	}

@@ -14,7 +14,6 @@ namespace ManageENC
     [ComImport]
 	public interface IManager
 	{
-		// Methods
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(1)]
 		void InstallPermit([In, MarshalAs(UnmanagedType.BStr)] string sPermitPath);
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(2)]
@@ -53,7 +52,6 @@ namespace ManageENC
 		void DownloadAndInstall([In] ManageENC.ENCProvider provider);
 		[DispId(0x11), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
 		void DeleteCells([In, MarshalAs(UnmanagedType.Interface)] CellsForUpdate pCells);
-		// Properties
 		/// <summary>
 		/// True while an installation started by one of the methods above is still running.
 		/// </summary>

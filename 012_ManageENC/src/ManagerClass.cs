@@ -14,11 +14,9 @@ namespace ManageENC
 	[ComImport]
     public class ManagerClass : IManager, Manager, _IManagerEvents_Event
 	{
-		// Events
 		public virtual extern event _IManagerEvents_OnMessageEventHandler OnMessage;
 		public virtual extern event _IManagerEvents_OnProgressEventHandler OnProgress;
 		public virtual extern event _IManagerEvents_OnFinishedEventHandler OnFinished;
-		// Methods
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(1)]
 		public virtual extern void InstallPermit([In, MarshalAs(UnmanagedType.BStr)] string sPermitPath);
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(2)]
@@ -57,7 +55,6 @@ namespace ManageENC
 		public virtual extern void DownloadAndInstall([In] ManageENC.ENCProvider provider);
 		[DispId(0x11), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
 		public virtual extern void DeleteCells([In, MarshalAs(UnmanagedType.Interface)] CellsForUpdate pCells);
-		// Properties
 		public virtual extern bool Busy { [DispId(0)] get; }
 	}
 

@@ -12,7 +12,6 @@ namespace ManageENC
     [ComImport]
 	public interface _IManagerEvents
 	{
-		// Methods
 		[DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
 		void OnMessage([MarshalAs(UnmanagedType.BStr)] string sInfo);
 		[DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
