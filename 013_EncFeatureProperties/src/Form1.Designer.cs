@@ -208,18 +208,18 @@ namespace EncFeatureProperties
                         int d2 = s[0].IndexOf("-", d1 + 1);
                         if (d1 != -1 && d2 != -1)
                         {
-                            string q = s[0].Substring(d2 + 1);
+                            string agencyText = s[0].Substring(d2 + 1);
 
                             ENCX.S57FeatureQuery fqq = new ENCX.S57FeatureQueryClass();
                             fqq.Construct(_manager, cellIdentifier);
 
-                            int vq;
-                            long lq;
-                            int sq;
-                            if (int.TryParse(q, out vq) && long.TryParse(s[1], out lq) && int.TryParse(s[2], out sq))
+                            int agencyValue;
+                            long fidnValue;
+                            int fidsValue;
+                            if (int.TryParse(agencyText, out agencyValue) && long.TryParse(s[1], out fidnValue) && int.TryParse(s[2], out fidsValue))
                             {
                                 ENCX.S57FeatureIdentifier fidq = new ENCX.S57FeatureIdentifierClass();
-                                fidq.Construct((short)vq, (int)lq, (short)sq, cellIdentifier);
+                                fidq.Construct((short)agencyValue, (int)fidnValue, (short)fidsValue, cellIdentifier);
 
                                 ENCX.S57FeatureIdentifiers fidqs = new ENCX.S57FeatureIdentifiersClass();
                                 fidqs.Add(fidq);
@@ -250,26 +250,26 @@ namespace EncFeatureProperties
             if (fid.Agency == fidq.Agency && fid.FIDN == fidq.FIDN && fid.FIDS == fidq.FIDS && fid.CellIdentifier.CellName == fidq.CellIdentifier.CellName && fid.CellIdentifier.Product == fidq.CellIdentifier.Product)
             {
                 var geom = _manager.Geometry(fid);
-                string smqgeom;
+                string geometryName;
                 switch (geom)
                 {
                     case ENCX.S57FeatureGeometry.FG_Area:
-                        smqgeom = "Area";
+                        geometryName = "Area";
                         break;
                     case ENCX.S57FeatureGeometry.FG_Line:
-                        smqgeom = "Line";
+                        geometryName = "Line";
                         break;
                     case ENCX.S57FeatureGeometry.FG_None:
-                        smqgeom = "None";
+                        geometryName = "None";
                         break;
                     case ENCX.S57FeatureGeometry.FG_Point:
-                        smqgeom = "Point";
+                        geometryName = "Point";
                         break;
                     case ENCX.S57FeatureGeometry.FG_Sounding:
-                        smqgeom = "Sounding";
+                        geometryName = "Sounding";
                         break;
                     default:
-                        smqgeom = "Unknown";
+                        geometryName = "Unknown";
                         break;
                 }
 
@@ -282,7 +282,7 @@ namespace EncFeatureProperties
                     products.Add(ToString(ENCX.S57Product.PD_WVS));
 
                 textBoxObjectClass.Text = featureInfo.FeatureID.ToString() + "\r\n" +
-                                          "Geometry: " + smqgeom + "\r\n" +
+                                          "Geometry: " + geometryName + "\r\n" +
                                           "Object Class: " + featureInfo.ObjectClass.Acronym + "  " + featureInfo.ObjectClass.Description + "\r\n" +
                                           "Products: " + string.Join(", ", products.ToArray()) + "\r\n";
 
