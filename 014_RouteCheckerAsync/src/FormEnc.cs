@@ -87,7 +87,7 @@ namespace RouteCheckerAsync
 		private Pen _wpPen        = new Pen(Color.FromArgb(220, Color.Green), 1.8f);
 		private Pen _legPen       = new Pen(Color.FromArgb(128, Color.DarkGreen), 2f);
 		private Pen _hitPen       = new Pen(Color.FromArgb(160, Color.Red), 1.8f);
-		private Pen _hitPen2      = new Pen(Color.FromArgb(200, Color.Red), 3f);
+		private Pen _hitCrossPen  = new Pen(Color.FromArgb(200, Color.Red), 3f);
 
 		private Pen _routeToHitPen = new Pen(Color.FromArgb(80, Color.Gray), 16f);
 
@@ -207,7 +207,7 @@ namespace RouteCheckerAsync
 			// 
 			// timerHighlightFeatures
 			// 
-			this.timerHighlightFeatures.Tick += new System.EventHandler(this.tikDrawHighlights);
+			this.timerHighlightFeatures.Tick += new System.EventHandler(this.timerHighlightFeatures_Tick);
 			// 
 			// lblTimeTaken
 			// 
@@ -365,7 +365,7 @@ namespace RouteCheckerAsync
 			m_routeCheck.OnCheckComplete += OnRouteCheckComplete;
 			m_routeCheck.OnCheckFailed += OnRouteCheckFailed;
 			m_dongleNotify.Register(m_lib.Dongle);
-			m_dongleNotify.OnDongleChangeEvt += m_notify_OnDongleChangeEvt;
+			m_dongleNotify.OnDongleChangeEvt += m_dongleNotify_OnDongleChangeEvt;
 			m_catNotify.Register(m_senc);
 			m_catNotify.OnChanged += m_catNotify_OnChanged;
 			S57Control1.MouseDoubleClick += OnControlMouseDoubleClick;
@@ -401,8 +401,7 @@ namespace RouteCheckerAsync
 		{
 			get
 			{
-				string sSencPath = @"C:\Program Files (x86)\ENCX SDK\Senc_Demo";
-				return sSencPath;
+				return @"C:\Program Files (x86)\ENCX SDK\Senc_Demo";
 			}
 		}
 
@@ -431,10 +430,10 @@ namespace RouteCheckerAsync
 			List<FeatureId> highlights = new List<FeatureId>();
 			foreach(var h in _hits)
 			{
-				var dis = m_draw.GeoPix.Point(h.hitPt);
+				var hitPixel = m_draw.GeoPix.Point(h.hitPt);
 				
-				float dx = e.X - dis.X;
-				float dy = e.Y - dis.Y;
+				float dx = e.X - hitPixel.X;
+				float dy = e.Y - hitPixel.Y;
 				
 				// A hit counts as hovered when the cursor is within 5 pixels of its screen
 				// position.
@@ -462,10 +461,10 @@ namespace RouteCheckerAsync
 			// Both set differences are needed: a change in either direction restarts the highlight
 			// cycle from the first feature. Hovering over the same features leaves the running
 			// cycle alone. FeatureId is a struct, so Except compares it by value.
-			var interim = highlights.Except(_highlights);
-			var triassic = _highlights.Except(highlights);
+			var newHighlights = highlights.Except(_highlights);
+			var droppedHighlights = _highlights.Except(highlights);
 
-			if(interim.Any() || triassic.Any())
+			if(newHighlights.Any() || droppedHighlights.Any())
 			{
 				_highlights = highlights;
 				_highlightIndex = 0;
@@ -490,7 +489,7 @@ namespace RouteCheckerAsync
 		/// Each tick highlights the next hovered feature in turn and wraps back to the first. An
 		/// empty list stops the timer and clears the highlight and the title.
 		/// </summary>
-		private void tikDrawHighlights(object sender, EventArgs e)
+		private void timerHighlightFeatures_Tick(object sender, EventArgs e)
 		{
 			if(!_highlights.Any())
 			{
@@ -532,7 +531,6 @@ namespace RouteCheckerAsync
 			pixelPoint.X = e.X;
 			pixelPoint.Y = e.Y;
 
-			m_geopointLastClicked = new GeoPointClass();
 			m_geopointLastClicked = m_draw.GeoPix.GeoPointFromPixelPoint(pixelPoint);
 
 			m_lastPointsClicked.Add(m_geopointLastClicked);
@@ -775,7 +773,7 @@ namespace RouteCheckerAsync
 		///  Dongle may have changed (been inserted or removed)
 		///  Check state and update UI to match.
 		/// </summary>
-		private void m_notify_OnDongleChangeEvt()
+		private void m_dongleNotify_OnDongleChangeEvt()
 		{
 			UpdateDongleLabel();
 
@@ -823,8 +821,8 @@ namespace RouteCheckerAsync
 
 			if (bDrawCross)
 			{
-				graphics.DrawLine(_hitPen2, r.Left, r.Top, r.Right, r.Bottom);
-				graphics.DrawLine(_hitPen2, r.Left, r.Bottom, r.Right, r.Top);
+				graphics.DrawLine(_hitCrossPen, r.Left, r.Top, r.Right, r.Bottom);
+				graphics.DrawLine(_hitCrossPen, r.Left, r.Bottom, r.Right, r.Top);
 			}
 			else
 			{
