@@ -283,9 +283,9 @@ public class RasControl : System.Windows.Forms.UserControl {
     }
     // Created before the zoom because it must capture the chart size and scroll position from
     // before the change.
-    KeepPosition m_keepPosition = new KeepPosition(pos, this);
+    KeepPosition keepPosition = new KeepPosition(pos, this);
     m_rasDraw.Magnify = magnifyPercent; // this is the main call to zoom in
-    m_keepPosition.RestorePosition();
+    keepPosition.RestorePosition();
   }
   public void MagnifyAtCentre(uint magnifyPercent) {
     Point ptMouse = new Point(Width / 2, Height / 2);
@@ -298,15 +298,15 @@ public class RasControl : System.Windows.Forms.UserControl {
     }
     // PageBounds is in hundredths of an inch: 850 gives 8.5. Times the DPI this is the page size in
     // device pixels, for example 8.5 * 600 = 5100.
-    double dXPixelsPerCM = e.PageBounds.Width / 100.0;
-    double dYPixelsPerCM = e.PageBounds.Height / 100.0;
-    double dPixXInInches = dXPixelsPerCM * e.Graphics.DpiX;
-    double dPixYInInches = dYPixelsPerCM * e.Graphics.DpiY;
+    double dPageWidthInches = e.PageBounds.Width / 100.0;
+    double dPageHeightInches = e.PageBounds.Height / 100.0;
+    double dPageWidthPixels = dPageWidthInches * e.Graphics.DpiX;
+    double dPageHeightPixels = dPageHeightInches * e.Graphics.DpiY;
     GdiHelper dcGDI = new GdiHelper(e.Graphics);
     // In anisotropic mode the window extent, which is the visible chart rectangle, is stretched to
     // the viewport extent, which is the page. X and y are scaled independently.
     dcGDI.SetMapMode(GdiHelper.MapMode.MM_ANISOTROPIC);
-    dcGDI.SetViewportExt((int)dPixXInInches, (int)dPixYInInches);
+    dcGDI.SetViewportExt((int)dPageWidthPixels, (int)dPageHeightPixels);
     ENCX.PixelRect prctTemp = m_rasDraw.GetRect();
     int iLeft = prctTemp.Left;
     int iTop = prctTemp.Top;
@@ -315,18 +315,18 @@ public class RasControl : System.Windows.Forms.UserControl {
     // The view's top-left corner maps to the page origin.
     dcGDI.SetWindowOrg(iLeft, iTop);
     dcGDI.SetWindowExt(iWidth, iHeight);
-    m_rasDraw.Draw((int)dcGDI.HDC);
+    m_rasDraw.Draw(dcGDI.HDC);
     // The HDC must be released before e.Graphics is used for the overlays.
     dcGDI.Release();
     if (PaintOverlaysEvent != null) {
       e.Graphics.PageUnit = GraphicsUnit.Pixel;
       // Scale the overlays to the same extent as the chart.
-      float fX = (float)dPixXInInches / iWidth;
-      float fY = (float)dPixYInInches / iHeight;
+      float fX = (float)dPageWidthPixels / iWidth;
+      float fY = (float)dPageHeightPixels / iHeight;
       e.Graphics.ResetTransform();
       e.Graphics.ScaleTransform(fX, fY, System.Drawing.Drawing2D.MatrixOrder.Prepend);
       // With Prepend the translation is applied first, moving the view to 0,0, and then the scale.
-      e.Graphics.TranslateTransform(-(float)iLeft, -(float)iTop, System.Drawing.Drawing2D.MatrixOrder.Prepend);
+      e.Graphics.TranslateTransform(-iLeft, -iTop, System.Drawing.Drawing2D.MatrixOrder.Prepend);
       Rectangle rectClip = new Rectangle(iLeft, iTop,
         iWidth - 1, iHeight - 1);
       // Clip so that the overlays don't go outside of the scrolling area.
@@ -447,12 +447,12 @@ public class RasControl : System.Windows.Forms.UserControl {
 
     // Snaps back to the new last full page, never below Minimum.
     if (bAdjustHPos) {
-      int hightestValue = hScrollBar.Maximum - hScrollBar.LargeChange;
-      hScrollBar.Value = hightestValue > hScrollBar.Minimum ? hightestValue : hScrollBar.Minimum;
+      int highestValue = hScrollBar.Maximum - hScrollBar.LargeChange;
+      hScrollBar.Value = highestValue > hScrollBar.Minimum ? highestValue : hScrollBar.Minimum;
     }
     if (bAdjustVPos) {
-      int hightestValue = vScrollBar.Maximum - vScrollBar.LargeChange;
-      vScrollBar.Value = hightestValue > vScrollBar.Minimum ? hightestValue : vScrollBar.Minimum;
+      int highestValue = vScrollBar.Maximum - vScrollBar.LargeChange;
+      vScrollBar.Value = highestValue > vScrollBar.Minimum ? highestValue : vScrollBar.Minimum;
     }
 
     if (bAdjustHPos || bAdjustVPos) {
@@ -506,34 +506,34 @@ public class RasControl : System.Windows.Forms.UserControl {
       SSize szClient = _rc.GetClientSize();
 
       // calculate the top left
-      Point pt2 = pt;
-      pt2.X -= (int)(szClient.x * 0.5 + 0.5);
-      pt2.Y -= (int)(szClient.y * 0.5 + 0.5);
+      Point ptTopLeft = pt;
+      ptTopLeft.X -= (int)(szClient.x * 0.5 + 0.5);
+      ptTopLeft.Y -= (int)(szClient.y * 0.5 + 0.5);
 
       // validate left and scroll if necessary
 
       ENCX.PixelSize sz = _rc.m_rasDraw.ChartSize;
 
-      if (pt2.X < 0) {
-        pt2.X = 0;
+      if (ptTopLeft.X < 0) {
+        ptTopLeft.X = 0;
       }
-      if (pt2.Y < 0) {
-        pt2.Y = 0;
+      if (ptTopLeft.Y < 0) {
+        ptTopLeft.Y = 0;
       }
 
       // Positions are clamped to 0..chart size, not to chart size minus the view.
-      if (pt2.X > sz.Width) {
-        pt2.X = sz.Width;
+      if (ptTopLeft.X > sz.Width) {
+        ptTopLeft.X = sz.Width;
       }
-      if (pt2.Y > sz.Height) {
-        pt2.Y = sz.Height;
+      if (ptTopLeft.Y > sz.Height) {
+        ptTopLeft.Y = sz.Height;
       }
 
-      _rc.hScrollBar.Value = pt2.X;
-      _rc.vScrollBar.Value = pt2.Y;
+      _rc.hScrollBar.Value = ptTopLeft.X;
+      _rc.vScrollBar.Value = ptTopLeft.Y;
       // Setting Value in code does not raise Scroll, so the view is moved here. It is forced
       // because the bars already hold the new values.
-      _rc.ScrollTo(pt2.X, pt2.Y, true);
+      _rc.ScrollTo(ptTopLeft.X, ptTopLeft.Y, true);
     }
   }
   private struct SSize {
