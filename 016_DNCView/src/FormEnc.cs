@@ -344,7 +344,7 @@ namespace DNCView
       S57Control1.Init( m_draw, m_lib.Dongle );
 
       m_dongleNotify.Register( m_lib.Dongle );
-      m_dongleNotify.OnDongleChangeEvt += m_notify_OnDongleChangeEvt;
+      m_dongleNotify.OnDongleChangeEvt += m_dongleNotify_OnDongleChangeEvt;
       m_catNotify.Register( m_senc );
       m_catNotify.OnChanged += s57Catalogue_OnChanged;
       m_vpfCatNotify.Register( m_venc );
@@ -380,7 +380,7 @@ namespace DNCView
       S57Control1.Invalidate();
     }
 
-    private void m_notify_OnDongleChangeEvt()
+    private void m_dongleNotify_OnDongleChangeEvt()
     {
       // Also repaint, because chart data is only displayed with an active dongle state.
       UpdateDongleLabel();
@@ -591,15 +591,15 @@ namespace DNCView
 
     private void OnCompScaleZoomFactorChanged( object sender, EventArgs e )
     {
-      double newCompScaleZoomFactor = (double)tbCompScaleZoomFactor.Value;
+      double sliderValue = tbCompScaleZoomFactor.Value;
       double ratio = tbCompScaleZoomFactor.Maximum / 10;
       // For example, slider 25 gives 25 / 5 = 5.0, and slider 0 gives 0.0, which is raised to
       // 0.001 below.
-      double dbl = newCompScaleZoomFactor / ratio; // Range 0.0 to 10.0
-      if ( dbl < 0.001 ) // Don't allow exactly zero.
-        dbl = 0.001;
+      double zoomFactor = sliderValue / ratio; // Range 0.0 to 10.0
+      if ( zoomFactor < 0.001 ) // Don't allow exactly zero.
+        zoomFactor = 0.001;
       IVPFDisplaySettings displaySettings = m_draw.VPFDisplaySettings;
-      displaySettings.CompilationScaleZoomFactor = dbl;
+      displaySettings.CompilationScaleZoomFactor = zoomFactor;
       S57Control1.Invalidate();  // Draw!
     }
 
