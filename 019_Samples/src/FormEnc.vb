@@ -200,13 +200,11 @@ Public Class FormEnc
         BtnTangential.Enabled = True
     End Sub
     Private Sub BtnMercator_Click(sender As Object, e As EventArgs) Handles BtnMercator.Click
-        Dim temp As Integer = draw.DisplayScale
         draw.ProjectionType = S57Projection.S57Projection_Mercator
         S57Control1.Invalidate()
         BtnCyl.Enabled = True
         BtnMercator.Enabled = False
         BtnTangential.Enabled = True
-        temp = draw.DisplayScale
     End Sub
 
     Private Sub BtnTangential_Click(sender As Object, e As EventArgs) Handles BtnTangential.Click
