@@ -171,36 +171,36 @@ namespace Encx.Wpf.S57Example
         void S57Viewport_OnBitmapUpdated()
         {
             // Iterate through the shape overlay collection
-            foreach (var shape in m_Shapes)
+            foreach (var marker in m_Shapes)
             {
-                var geoPt = shape.Value;
-                var s = shape.Key;
+                var geoPt = marker.Value;
+                var shape = marker.Key;
                 // PointInView below describes this conversion, so nothing else may be converted
                 // between the two.
-                var pixPt = S57Viewport.S57Draw.GeoPix.Point(shape.Value);
+                var pixPt = S57Viewport.S57Draw.GeoPix.Point(geoPt);
 
                 // If there's a style add it
                 if (Resources["overlayShapeStyle"] is Style defaultShapeStyle)
-                    s.Style = defaultShapeStyle;
+                    shape.Style = defaultShapeStyle;
 
                 // If the point is in view.
                 if (S57Viewport.S57Draw.GeoPix.PointInView)
                 {
                     // Offsetting by half the size centres the shape on the point: a 20x20 circle
                     // at pixel (100,50) goes at left 90, top 40.
-                    s.Visibility = Visibility.Visible;
+                    shape.Visibility = Visibility.Visible;
 
                     // Add the shapes to the canvas
-                    Canvas.SetLeft(s, pixPt.X - (s.Width / 2));
-                    Canvas.SetTop(s, pixPt.Y - (s.Height / 2));
+                    Canvas.SetLeft(shape, pixPt.X - (shape.Width / 2));
+                    Canvas.SetTop(shape, pixPt.Y - (shape.Height / 2));
 
                     // Ensure no multiple subscription to the MouseDown event
-                    if (s.Parent == null)
+                    if (shape.Parent == null)
                     {
                         // Parent is null only until the Add below, so each shape gets one click
                         // handler, attached the first time it is in view. The handler captures
                         // this shape's geoPt.
-                        s.MouseDown += (sender, e) =>
+                        shape.MouseDown += (sender, e) =>
                         {
                             S57Viewport.UpdatePosition(geoPt);
                             // Marks the click handled so it does not also reach the window's
@@ -208,11 +208,11 @@ namespace Encx.Wpf.S57Example
                             e.Handled = true;
                             S57Viewport.InvalidateVisual();
                         };
-                        MyCanvas.Children.Add(s);
+                        MyCanvas.Children.Add(shape);
                     }
                 }
                 else
-                    s.Visibility = Visibility.Hidden;
+                    shape.Visibility = Visibility.Hidden;
             }
         }
     }

@@ -67,11 +67,11 @@ namespace Encx.Wpf.S57Example
             };
             ArrowGrid.BeginAnimation(OpacityProperty, opacityDoubleAnimation, HandoffBehavior.Compose);
 
-            var colStoryBoard = new ColorAnimation(UnfocusedColour, new TimeSpan(0, 0, 0, 0, 500))
+            var colourAnimation = new ColorAnimation(UnfocusedColour, new TimeSpan(0, 0, 0, 0, 500))
             {
                 BeginTime = new TimeSpan(0, 0, 0, 1, 0)
             };
-            Arrow.Fill.BeginAnimation(SolidColorBrush.ColorProperty, colStoryBoard);
+            Arrow.Fill.BeginAnimation(SolidColorBrush.ColorProperty, colourAnimation);
 
             // scale it down
             var sizeDoubleAnimation = new DoubleAnimation(UnfocusedScale, new TimeSpan(0, 0, 0, 0, 500))
@@ -91,8 +91,8 @@ namespace Encx.Wpf.S57Example
             // re-entering within its 1 s delay cancels the fade.
             ArrowGrid.BeginAnimation(OpacityProperty, opacityDoubleAnimation);
 
-            var colStoryBoard = new ColorAnimation(FocusedColour, new TimeSpan(0, 0, 0, 0, 500));
-            Arrow.Fill.BeginAnimation(SolidColorBrush.ColorProperty, colStoryBoard);
+            var colourAnimation = new ColorAnimation(FocusedColour, new TimeSpan(0, 0, 0, 0, 500));
+            Arrow.Fill.BeginAnimation(SolidColorBrush.ColorProperty, colourAnimation);
 
             // scale it up
             var sizeDoubleAnimation = new DoubleAnimation(1.0, new TimeSpan(0, 0, 0, 0, 500));
