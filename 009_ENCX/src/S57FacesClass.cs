@@ -11,7 +11,6 @@ namespace ENCX {
     [ComImport()]
     public class S57FacesClass : IS57Faces, S57Faces, System.Collections.IEnumerable {
         
-        // Hidden attribute(s) added to the method.
         [DispId(-4)]
         [System.Runtime.InteropServices.TypeLibFunc(System.Runtime.InteropServices.TypeLibFuncFlags.FRestricted)]
         [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalType="System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, Cu" +

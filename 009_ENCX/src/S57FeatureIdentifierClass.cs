@@ -13,30 +13,24 @@ namespace ENCX {
     [ComImport()]
     public class S57FeatureIdentifierClass : IS57FeatureIdentifier, S57FeatureIdentifier {
         
-        // Hidden attribute(s) added to the method.
         [DispId(5)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string ToString();
         
-        // Hidden attribute(s) added to the method.
         [DispId(6)]
         public virtual extern void Construct([In()] short Agency, [In()] int FIDN, [In()] short FIDS, [In()][MarshalAs(UnmanagedType.Interface)] S57CellIdentifier piCellID);
         
-        // Hidden attribute(s) added to the method.
         [DispId(7)]
         public virtual extern void FromString([In()][MarshalAs(UnmanagedType.BStr)] string val);
         
-        // Hidden attribute(s) added to the method.
         [DispId(9)]
         [TypeLibFunc((System.Runtime.InteropServices.TypeLibFuncFlags.FRestricted | System.Runtime.InteropServices.TypeLibFuncFlags.FHidden))]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         public virtual extern uint Address();
         
-        // Hidden attribute(s) added to the method.
         [DispId(10)]
         public virtual extern void ConstructEx([In()] short Agency, [In()] int FIDN, [In()] short FIDS, [In()][MarshalAs(UnmanagedType.Interface)] S57CellIdentifier piCellID, [In()] int index);
         
-        // Hidden attribute(s) added to the method.
         [DispId(12)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string ToStringEx();

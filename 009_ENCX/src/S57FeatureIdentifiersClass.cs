@@ -13,7 +13,6 @@ namespace ENCX {
     [ComImport()]
     public class S57FeatureIdentifiersClass : IS57FeatureIdentifiers, S57FeatureIdentifiers, System.Collections.IEnumerable {
         
-        // Hidden attribute(s) added to the method.
         [DispId(-4)]
         [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalType="System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, Cu" +
             "stomMarshalers, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3" +
@@ -21,19 +20,15 @@ namespace ENCX {
         [System.Runtime.InteropServices.TypeLibFunc(System.Runtime.InteropServices.TypeLibFuncFlags.FRestricted)]
         public virtual extern System.Collections.IEnumerator GetEnumerator();
         
-        // Hidden attribute(s) added to the method.
         [DispId(2)]
         public virtual extern void Add([In()][MarshalAs(UnmanagedType.Interface)] S57FeatureIdentifier FeatureID);
         
-        // Hidden attribute(s) added to the method.
         [DispId(3)]
         public virtual extern void Remove([In()] int nIndex);
         
-        // Hidden attribute(s) added to the method.
         [DispId(4)]
         public virtual extern void Clear();
         
-        // Hidden attribute(s) added to the method.
         [DispId(5)]
         [TypeLibFunc((System.Runtime.InteropServices.TypeLibFuncFlags.FRestricted | System.Runtime.InteropServices.TypeLibFuncFlags.FHidden))]
         [return: ComAliasName("ENCX.ULONG_PTR")]

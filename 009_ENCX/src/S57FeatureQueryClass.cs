@@ -12,19 +12,15 @@ namespace ENCX {
     [ComImport()]
     public class S57FeatureQueryClass : IS57FeatureQuery, S57FeatureQuery {
         
-        // Hidden attribute(s) added to the method.
         [DispId(1)]
         public virtual extern void Construct([In()][MarshalAs(UnmanagedType.Interface)] S57Manager manager, [In()][MarshalAs(UnmanagedType.Interface)] S57CellIdentifier cellId);
         
-        // Hidden attribute(s) added to the method.
         [DispId(2)]
         public virtual extern void SetAreaFilter([In()][MarshalAs(UnmanagedType.Interface)] GeoRect rect);
         
-        // Hidden attribute(s) added to the method.
         [DispId(3)]
         public virtual extern void SetFeatureFilter([In()][MarshalAs(UnmanagedType.Interface)] S57FeatureIdentifiers featureIds, [In()] bool bInclude);
         
-        // Hidden attribute(s) added to the method.
         [DispId(4)]
         public virtual extern void SetObjectFilter([In()][MarshalAs(UnmanagedType.Interface)] S57ObjectClassCollection ObjectClassCollection, [In()] bool bInclude);
 

@@ -15,85 +15,67 @@ namespace ENCX {
     [ComImport()]
     public class S57ManagerClass : IS57Manager, S57Manager {
         
-        // Hidden attribute(s) added to the method.
         [DispId(1)]
         public virtual extern void OpenSenc([In()][MarshalAs(UnmanagedType.Interface)] Library EncXLibrary, [In()][MarshalAs(UnmanagedType.BStr)] string sSencFolder);
         
-        // Hidden attribute(s) added to the method.
         [DispId(3)]
         public virtual extern void CloseSenc();
         
-        // Hidden attribute(s) added to the method.
         [DispId(7)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern S57CellIdentifiers Cells([In()][MarshalAs(UnmanagedType.Interface)] S57ProductAndUsages ProductAndUsages, [In()][MarshalAs(UnmanagedType.Interface)] GeoRect cr);
         
-        // Hidden attribute(s) added to the method.
         [DispId(8)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern S57CellInfo CellInfo([In()][MarshalAs(UnmanagedType.Interface)] S57CellIdentifier piCellID);
         
-        // Hidden attribute(s) added to the method.
         [DispId(9)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern S57ObjectClass ObjectClass([In()][MarshalAs(UnmanagedType.Interface)] S57FeatureIdentifier fid);
         
-        // Hidden attribute(s) added to the method.
         [DispId(10)]
         public virtual extern S57FeatureGeometry Geometry([In()][MarshalAs(UnmanagedType.Interface)] S57FeatureIdentifier pifid);
         
-        // Hidden attribute(s) added to the method.
         [DispId(11)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern S57FeatureInfo FeatureInfo([In()][MarshalAs(UnmanagedType.Interface)] S57FeatureIdentifier pifid);
         
-        // Hidden attribute(s) added to the method.
         [DispId(12)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern S57FeaturePoint FeatureInfoPoint([In()][MarshalAs(UnmanagedType.Interface)] S57FeatureIdentifier pifid);
         
-        // Hidden attribute(s) added to the method.
         [DispId(13)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern S57FeatureLine FeatureInfoLine([In()][MarshalAs(UnmanagedType.Interface)] S57FeatureIdentifier pifid);
         
-        // Hidden attribute(s) added to the method.
         [DispId(14)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern S57FeatureArea FeatureInfoArea([In()][MarshalAs(UnmanagedType.Interface)] S57FeatureIdentifier pifid);
         
-        // Hidden attribute(s) added to the method.
         [DispId(15)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern S57FeatureSounding FeatureInfoSounding([In()][MarshalAs(UnmanagedType.Interface)] S57FeatureIdentifier pifid);
         
-        // Hidden attribute(s) added to the method.
         [DispId(16)]
         public virtual extern void RunInstallApplication([In()][MarshalAs(UnmanagedType.BStr)] string pathToApplication);
         
-        // Hidden attribute(s) added to the method.
         [DispId(17)]
         public virtual extern void OpenSenc2([In()][MarshalAs(UnmanagedType.Interface)] Library EncXLibrary, [In()][MarshalAs(UnmanagedType.Interface)] S57ManagerInitialisationData p);
         
-        // Hidden attribute(s) added to the method.
         [DispId(18)]
         public virtual extern void OpenSencAndWVS([In()][MarshalAs(UnmanagedType.Interface)] Library EncXLibrary, [In()][MarshalAs(UnmanagedType.BStr)] string sSencFolder, [In()][MarshalAs(UnmanagedType.BStr)] string sWVSFileOrFolder);
         
-        // Hidden attribute(s) added to the method.
         [DispId(23)]
         [System.Runtime.InteropServices.TypeLibFunc(System.Runtime.InteropServices.TypeLibFuncFlags.FRestricted)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string UserPermit();
         
-        // Hidden attribute(s) added to the method.
         [DispId(24)]
         public virtual extern bool IsValidSencFolder([In()][MarshalAs(UnmanagedType.BStr)] string sPath);
         
-        // Hidden attribute(s) added to the method.
         [DispId(25)]
         public virtual extern void CreateSencFolder([In()][MarshalAs(UnmanagedType.BStr)] string sPath);
         
-        // Hidden attribute(s) added to the method.
         [DispId(28)]
         [TypeLibFunc((System.Runtime.InteropServices.TypeLibFuncFlags.FRestricted | System.Runtime.InteropServices.TypeLibFuncFlags.FHidden))]
         [return: ComAliasName("ENCX.ULONG_PTR")]

@@ -12,7 +12,6 @@ namespace ENCX {
     [ComImport()]
     public class S57ManagerInitialisationDataClass : IS57ManagerInitialisationData, S57ManagerInitialisationData {
         
-        // Hidden attribute(s) added to the method.
         [DispId(6)]
         [TypeLibFunc((System.Runtime.InteropServices.TypeLibFuncFlags.FRestricted | System.Runtime.InteropServices.TypeLibFuncFlags.FHidden))]
         [return: ComAliasName("ENCX.ULONG_PTR")]

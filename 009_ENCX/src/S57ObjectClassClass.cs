@@ -12,15 +12,12 @@ namespace ENCX {
     [ComImport()]
     public class S57ObjectClassClass : IS57ObjectClass, S57ObjectClass {
         
-        // Hidden attribute(s) added to the method.
         [DispId(4)]
         public virtual extern void Construct([In()][MarshalAs(UnmanagedType.BStr)] string Acronym);
         
-        // Hidden attribute(s) added to the method.
         [DispId(5)]
         public virtual extern bool IsInProduct([In()] S57Product Product);
         
-        // Hidden attribute(s) added to the method.
         [DispId(6)]
         [TypeLibFunc((System.Runtime.InteropServices.TypeLibFuncFlags.FRestricted | System.Runtime.InteropServices.TypeLibFuncFlags.FHidden))]
         [return: ComAliasName("ENCX.ULONG_PTR")]

@@ -11,7 +11,6 @@ namespace ENCX {
     [ComImport()]
     public class S57ProductAndUsageClass : IS57ProductAndUsage, S57ProductAndUsage {
         
-        // Hidden attribute(s) added to the method.
         [DispId(3)]
         [TypeLibFunc((System.Runtime.InteropServices.TypeLibFuncFlags.FRestricted | System.Runtime.InteropServices.TypeLibFuncFlags.FHidden))]
         [return: ComAliasName("ENCX.ULONG_PTR")]

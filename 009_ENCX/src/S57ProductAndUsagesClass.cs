@@ -13,7 +13,6 @@ namespace ENCX {
     [ComImport()]
     public class S57ProductAndUsagesClass : IS57ProductAndUsages, S57ProductAndUsages, System.Collections.IEnumerable {
         
-        // Hidden attribute(s) added to the method.
         [DispId(-4)]
         [System.Runtime.InteropServices.TypeLibFunc(System.Runtime.InteropServices.TypeLibFuncFlags.FRestricted)]
         [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalType="System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, Cu" +
@@ -21,25 +20,20 @@ namespace ENCX {
             "a")]
         public virtual extern System.Collections.IEnumerator GetEnumerator();
         
-        // Hidden attribute(s) added to the method.
         [DispId(2)]
         public virtual extern void Add([In()][MarshalAs(UnmanagedType.Interface)] S57ProductAndUsage ProductAndUsage);
         
-        // Hidden attribute(s) added to the method.
         [DispId(3)]
         public virtual extern void Remove([In()] int nIndex);
         
-        // Hidden attribute(s) added to the method.
         [DispId(4)]
         public virtual extern void Clear();
         
-        // Hidden attribute(s) added to the method.
         [DispId(5)]
         [TypeLibFunc((System.Runtime.InteropServices.TypeLibFuncFlags.FRestricted | System.Runtime.InteropServices.TypeLibFuncFlags.FHidden))]
         [return: ComAliasName("ENCX.ULONG_PTR")]
         public virtual extern uint Address();
         
-        // Hidden attribute(s) added to the method.
         [DispId(6)]
         public virtual extern void RestoreDefault();
     }
